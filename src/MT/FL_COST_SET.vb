@@ -26,7 +26,7 @@ Public Class FL_COST_SET
 
             ' Adapter index matches table index, so Da(1) is the one that writes Ds.Tables(1) on
             ' save.
-            Da = MySqlDataAdapter({"ame_mt_acc_set", "ame_sys_add_cost", "ame_sys_pro_hie"}, "MT_GEN_SET", _
+            Da = CustomClass.CustomModule.MySqlDataAdapter({"ame_mt_acc_set", "ame_sys_add_cost", "ame_sys_pro_hie"}, "MT_GEN_SET", _
                                   {"var_type = @var_type AND var_groupid = 'NA' AND var_subgroupid = 'NA'", _
                                    "var_id = @var_id", "int_id = @int_id"}, Ds)
 

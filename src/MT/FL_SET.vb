@@ -54,7 +54,7 @@ Public Class FL_SET
                 If K_CUR.Checked Then
                     Dim dtM_CUR As DataTable = GetTable("ame_mt_cur T1", "CONCAT(T1.var_name, ' (', T1.var_id, ')')", , {"tin_default", "=", 1})
                     If dtM_CUR.Rows.Count > 0 Then
-                        L_CUR.Text = "Your home currency is: " & dtM_CUR(0)(0)
+                        L_CUR.Text = "Your home currency is: " & dtM_CUR.Rows(0)(0)
                     End If
                     K_CUR.Enabled = False
                     VisibleCtrl(False, T_CUR, B_CUR)
@@ -88,7 +88,7 @@ Public Class FL_SET
             ' stored as TRUE; otherwise the global rate becomes 0.
             Dim dt As DataTable = GetTable("ame_sys_config", "var_desc", , {"var_id", "=", "DEFAULT_VAT", "AND", "var_name", "=", "TRUE"})
             If dt.Rows.Count > 0 Then
-                System_DefaultVAT = ToDouble(dt(0)(0), P_DEC_PER_SYS)
+                System_DefaultVAT = ToDouble(dt.Rows(0)(0), P_DEC_PER_SYS)
             Else
                 System_DefaultVAT = 0
             End If
@@ -153,7 +153,7 @@ Public Class FL_SET
                         ' USD is only a suggestion and is filled in only when that currency row
                         ' exists.
                         Dim dtM_CUR As DataTable = GetTable("ame_mt_cur T1", "T1.var_id", , {"var_id", "=", "USD"})
-                        If dtM_CUR.Rows.Count > 0 Then T_CUR.Text = dtM_CUR(0)(0)
+                        If dtM_CUR.Rows.Count > 0 Then T_CUR.Text = dtM_CUR.Rows(0)(0)
                     Else
                         ' Declining the warning unchecks the box again, so nothing is switched on.
                         K_CUR.Checked = False

@@ -34,15 +34,15 @@ Partial Public Class MT_ITE_MAIN
         Dim _G4 As CustomClass.CustomDataGridView = DGV4
 
         Call GridHeader(_G4,
-                        {"", "Option Code", "Option", "Inventory", "Barcode", "Item Code", "Price", "Delivery", "Min Delivery", "Max Delivery", "Item ID", "Image Path"},
-                        {4, 10, 15, 7, 10, 10, 10, 7, 8, 8, 15, 8},
+                        {"", "Option Code", "Option", "Inventory", "Barcode", "Item Code", "Price", "Delivery", "Min Delivery", "Max Delivery", "Item ID", "Image Path", "Generated"},
+                        {4, 10, 15, 7, 10, 10, 10, 7, 8, 8, 15, 8, 8},
                         {"", "Inventory", "Delivery"}, {ColumnType.Normal, ColumnType.Normal, ColumnType.Normal})
 
         Dim _G2 As CustomClass.CustomDataGridView = DGV2
         Call GridHeader(_G2, {"Key", "Value"}, {25, 25})
 
         Dim _G3 As CustomClass.CustomDataGridView = DGV3
-        Call GridHeader(_G3, {"Key", "Value"}, {25, 25})
+        Call GridHeader(_G3, {"Key", "Value", "UOM", "Quantity", "Weight", "Width", "Height", "Remark"}, {25, 25, 10, 10, 10, 10, 10, 25})
 
 
         Dim _yt As New DataGridViewImageColumn
@@ -91,8 +91,8 @@ Partial Public Class MT_ITE_MAIN
         Dim __DT As DataTable = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", "").Tables(0)
         ' With no row, both decimals stay 0 and the formats below become "N0".
         If __DT.Rows.Count > 0 Then
-            Var_Decimal_Qty = __DT(0)("int_qty")
-            Var_Decimal_Price = __DT(0)("int_price")
+            Var_Decimal_Qty = __DT.Rows(0)("int_qty")
+            Var_Decimal_Price = __DT.Rows(0)("int_price")
         End If
         ' Indexes 6, 8 and 9 are Price, Min Delivery and Max Delivery. Price uses the price
         ' decimals and the two delivery limits use the quantity decimals, so the decimals must be

@@ -363,7 +363,7 @@ Partial Public Class MT_ITE_MAIN
                                                                 End Sub)
 
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++ Load Image
-            Dim ImageUrl As String = NullOK(DS.Tables(3)(0)(0))
+            Dim ImageUrl As String = NullOK(DS.Tables(3).Rows(0)(0))
 
             ' TEMPORARY is refreshed only if it already exists. Its image files are deleted first,
             ' and the copy does not overwrite. Without the delete, a file that is still there
@@ -399,7 +399,7 @@ Partial Public Class MT_ITE_MAIN
             Dim Loc_Path As String = NullOK(GetTable("ame_sys_config",
                                                      "COALESCE(var_name,'')",
                                                      ,
-                                                     {"var_id", "=", "IMG_PATH"})(0)(0))
+                                                     {"var_id", "=", "IMG_PATH"}).Rows(0)(0))
             Dim Loc_Index As Integer = 0
             Dim Loc_PicChange As Boolean
             If DirectoryExists(Loc_Path) Then

@@ -89,7 +89,7 @@ Partial Public Class MT_ITE_MAIN
                                     ' height: a row 22 pixels high gives a 22 x 22 bitmap, so the
                                     ' aspect ratio is not kept. Any failure, such as a missing
                                     ' file or a file that is not an image, skips only that row.
-                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & r.Cells(12).Value)
+                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(12).Value))
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
                                         Bitmap.Save(dat_dest & "\MT_ITE\thumb\" & r.Cells(12).Value)
@@ -187,7 +187,7 @@ Partial Public Class MT_ITE_MAIN
                 var.ForEach(Sub(r)
                                 Try
 
-                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & r.Cells(12).Value)
+                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(12).Value))
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
                                         Bitmap.Save(dat_dest & "\MT_ITE\TEMPORARY\thumb\" & r.Cells(12).Value)
@@ -562,7 +562,6 @@ Partial Public Class MT_ITE_MAIN
             ' stops the load.
             dat_data.Tables(2).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r)
                                                                         DGV3.Rows.Add( _
-                                                                                       False, _
                                                                                        r.Item(0), _
                                                                                        r.Item(1), _
                                                                                        r.Item(2), _

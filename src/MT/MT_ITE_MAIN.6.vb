@@ -140,7 +140,7 @@ Partial Public Class MT_ITE_MAIN
             ' The image is read from disk on every header paint and must exist under the startup
             ' folder. It is drawn 24x24 at about the centre: for a cell at X 0 with width 100, it
             ' starts at X 37.
-            e.Graphics.DrawImage(Image.FromFile(Application.StartupPath & "\FILE\IMG\ImageHeader.png"), (e.CellBounds.X + e.CellBounds.Width / 2) - 13, e.CellBounds.Y, 24, 24)
+            e.Graphics.DrawImage(Image.FromFile(Application.StartupPath & "/File/IMG/ImageHeader.png"), CInt((e.CellBounds.X + e.CellBounds.Width / 2) - 13), e.CellBounds.Y, 24, 24)
             e.Handled = True
         End If
     End Sub
@@ -367,13 +367,13 @@ Partial Public Class MT_ITE_MAIN
         AddHandler TXT_GRID.KeyDown, AddressOf OnKeyDownCell
     End Sub
     ''' <summary>
-    ''' F5 clicks BTN_GRID. F12 opens an inline item search positioned next to the current cell.
+    ''' F5 clicks Var_Button. F12 opens an inline item search positioned next to the current cell.
     ''' </summary>
     Sub OnKeyDownCell(sender As Object, e As KeyEventArgs)
         Try
             '======================================================================================================================
             If e.KeyCode = Keys.F5 Then
-                BTN_GRID.PerformClick()
+                Var_Button.PerformClick()
             ElseIf e.KeyCode = Keys.F12 Then
                 '------------------------------------------------------------------------------------------------------------------
                 'DECLARATION

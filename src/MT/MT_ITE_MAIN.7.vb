@@ -31,11 +31,11 @@ Partial Public Class MT_ITE_MAIN
     ''' </summary>
     Sub Temp_Form_Closing(sender As Object, e As FormClosingEventArgs)
         Select Case CTRL
-            Case CTRL_KEYPRESS.ENTRY_NO
+            Case CTRL_KEYPRESS.T_ID
                 T_ID.Focus()
-            Case CTRL_KEYPRESS.GROUP
+            Case CTRL_KEYPRESS.T_GRO
                 T_GRO.Focus()
-            Case CTRL_KEYPRESS.UNIT
+            Case CTRL_KEYPRESS.T_UOM
                 T_UOM.Focus()
             Case Else
                 DGV1.Focus()
@@ -49,16 +49,16 @@ Partial Public Class MT_ITE_MAIN
             If .SelectedRows.Count > 0 Then
                 With .SelectedRows.Item(0)
                     Select Case CTRL
-                        Case CTRL_KEYPRESS.ENTRY_NO
+                        Case CTRL_KEYPRESS.T_ID
                             ARR_INDEX(41) = INDEX_NUM("sm_ite", .Cells(0).Value, "")
                             B_N.PerformClick()
                             F.Close()
-                        Case CTRL_KEYPRESS.GROUP
+                        Case CTRL_KEYPRESS.T_GRO
                             T_GRO.Text = .Cells(0).Value
                             C_PREFIX.SelectedValue = NullOK(.Cells("Prefix Number").Value)
-                        Case CTRL_KEYPRESS.UNIT
+                        Case CTRL_KEYPRESS.T_UOM
                             T_UOM.Text = .Cells(0).Value
-                        Case CTRL_KEYPRESS.ITEM_ID
+                        Case CTRL_KEYPRESS.T_ITE
                             ' The picked item ID is written into the row of DGV1's current cell,
                             ' so a current cell must exist.
                             Dim rw As DataGridViewRow = DGV1.Rows(DGV1.CurrentCell.RowIndex)
