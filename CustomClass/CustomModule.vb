@@ -254,6 +254,7 @@ Public Module CustomModule
     End Function
 
     ''' One adapter per table (index = ds.Tables index); no where gives an empty table with its schema.
+    ''' No command builder is attached here: the callers attach their own, whose settings must be the ones that apply.
     Public Function MySqlDataAdapter(ByVal tables() As String, ByVal formName As String, ByVal wheres() As String,
                                      ByRef ds As DataSet) As MySqlClient.MySqlDataAdapter()
         If ds Is Nothing Then ds = New DataSet(formName)
@@ -271,7 +272,6 @@ Public Module CustomModule
             Dim da As New MySqlClient.MySqlDataAdapter(cmd)
             da.FillSchema(ds, SchemaType.Source, tables(i))
             da.Fill(ds, tables(i))
-            Dim cb As New MySqlClient.MySqlCommandBuilder(da)
             result(i) = da
         Next
         Return result

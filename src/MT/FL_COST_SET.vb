@@ -36,13 +36,6 @@ Public Class FL_COST_SET
             DGV2.DataSource = _DS.Tables(1)
 
 
-            DGV2.Columns(0).Visible = False
-            DGV2.Columns(1).Width = 200
-            DGV2.Columns(3).Width = 200
-
-            DGV2.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-
-
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ERR, MSG_KEY.EXPTR, ex.Message)
 
@@ -106,8 +99,10 @@ Public Class FL_COST_SET
                                                                                         {"var_name", "Additional Costing: " & r(1)})
                                                               End Sub)
 
-            ' The builder supplies the UPDATE command that Da(1).Update needs.
+            ' The builder supplies the UPDATE command that Da(1).Update needs; SetAllValues makes it
+            ' write every column, since AcceptChanges left no column that differs from its original.
             Dim cb As New MySqlCommandBuilder(Da(1))
+            cb.SetAllValues = True
             Da(1).Update(Ds.Tables(1))
 
             Loading_Message(MSG_TYPE.MsgOK, MSG_KEY.SUCCS)
@@ -171,6 +166,15 @@ Public Class FL_COST_SET
     Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
         MyOverFlowMenuStrip(MAIN)
+        ' Set here, not in New: Mono makes the bound columns again when the form is shown.
+        DGV2.Columns(0).Visible = False
+        DGV2.Columns(1).Width = 200
+        DGV2.Columns(3).Width = 200
+
+        DGV2.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        ' Mono registers a shortcut only when it is set on an item already on its menu, so Ctrl+S is set again.
+        M_SAVE.ShortcutKeys = Keys.None
+        M_SAVE.ShortcutKeys = Keys.Control Or Keys.S
     End Sub
 End Class
 End Namespace

@@ -70,7 +70,7 @@ Public Class FL_SET
     End Sub
     Sub MyInsert_Detail()
         Try
-            ' DialogResult is reset to None because B_OK closes the dialog with OK by default.
+            ' DialogResult stays None (B_OK closes the dialog only through the OK set after saving).
             ' This keeps the form open and saves nothing.
             If MyPermission(FrmRep.Form, Permission.Edit, UCase(Name)) Then
                 DialogResult = DialogResult.None : Exit Sub
@@ -110,8 +110,11 @@ Public Class FL_SET
             ' flags are saved. All MDI children are then closed.
             If K_CUR.Checked And K_CUR.Enabled = True Then
                 UpdateTable("ame_mt_cur", {"var_id", "=", T_CUR.Text.Trim}, {"tin_default", 1})
-                For Each Child As Form In F.MdiChildren : Child.Close() : Next
+                ' Dispose, not Close: Mono ignores Close on the children this modal dialog has disabled.
+                For Each Child As Form In F.MdiChildren : Child.Dispose() : Next
             End If
+            ' OK closes the dialog only after a save: Mono raises FormClosing as soon as DialogResult is set.
+            DialogResult = DialogResult.OK
         Catch ex As Exception
             Loading_Message(0, MSG_KEY.Error, ex.Message)
         End Try

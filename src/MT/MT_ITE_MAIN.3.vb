@@ -59,7 +59,7 @@ Partial Public Class MT_ITE_MAIN
 
         ' A column instance can belong to only one grid, so DGV4 gets a clone.
         _yt2 = DirectCast(_yt.Clone(), DataGridViewImageColumn)
-        _yt.Name = "ImageClone"
+        _yt2.Name = "ImageClone"
         _yt2.DisplayIndex = 1
 
         DGV4.Columns.Add(_yt2)

@@ -82,8 +82,8 @@ Partial Public Class MT_ITE_MAIN
             ' reported.
             el = (From apt As DataGridViewRow In .DGV1.Rows
                   Where Not apt.IsNewRow
-                  Where IsNothing(apt.Cells(0).Value)
-                  Select apt.Cells(0)).FirstOrDefault()
+                  Where IsNothing(apt.Cells(1).Value)
+                  Select apt.Cells(1)).FirstOrDefault()
             If Not IsNothing(el) Then
                 MsgBox("The item '" & el.Value & "' is already existed.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
                 .TC1.SelectedTab = .TC1_TP1
@@ -94,12 +94,12 @@ Partial Public Class MT_ITE_MAIN
             '++++++++++++++++++++++
             Dim Loc_Name = (From apt As DataGridViewRow In .DGV1.Rows
                             Where Not apt.IsNewRow
-                            Group apt By Key = apt.Cells(0).Value.ToString()
+                            Group apt By Key = apt.Cells(1).Value.ToString()
                                 Into Group
                             Where Group.Count > 1
                             Select Key, Group).FirstOrDefault()
 
-            ' Rows are grouped by the ID text in column 0. Only the first duplicated ID is
+            ' Rows are grouped by the ID text in column 1. Only the first duplicated ID is
             ' reported. Every row carrying that ID is painted LightCoral, and nothing here resets
             ' that color later.
             If Not IsNothing(Loc_Name) Then
@@ -109,7 +109,7 @@ Partial Public Class MT_ITE_MAIN
 
                 .DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(apt) Not apt.IsNewRow) _
-                    .Where(Function(apt) apt.Cells(0).Value.ToString = Loc_Name.Key) _
+                    .Where(Function(apt) apt.Cells(1).Value.ToString = Loc_Name.Key) _
                     .ToList().ForEach(Sub(apt)
                                           apt.Cells(0).Style.BackColor = Color.LightCoral
                                       End Sub)
@@ -238,13 +238,13 @@ Partial Public Class MT_ITE_MAIN
         With Me
             Dim apLst As List(Of List(Of Control)) = New List(Of List(Of Control))()
 
-            ' Only visible combo boxes take part. Each one starts as its own one-item list before
-            ' Function_Recursive combines them.
+            ' Only visible combo boxes take part. The tag labels of each one's option panel
+            ' (FPL_<Tag>) make one list before Function_Recursive combines them.
             .SC1.Panel1.Controls _
                 .Cast(Of Control).Where(Function(apt) TypeOf apt Is ComboBox) _
                 .Where(Function(apt) CType(apt, ComboBox).Visible) _
                 .ToList().ForEach(Sub(apt)
-                                      apLst.Add(New List(Of Control) From {apt})
+                                      apLst.Add(.SC1.Panel1.Controls("FPL_" & CStr(apt.Tag)).Controls.Cast(Of Control).ToList())
                                   End Sub)
 
             Dim apIPLst As List(Of List(Of Control)) = Function_Recursive(apLst, Nothing)
@@ -269,19 +269,20 @@ Partial Public Class MT_ITE_MAIN
                                     apAdd = ""
 
                                     apt.ForEach(Sub(a)
-                                                    ' The variant ID is the combo Tags joined with no
-                                                    ' separator. Tags "A" and "B" give "AB", so
-                                                    ' different Tag sets can build the same ID. The
-                                                    ' duplicate check at save time catches that.
-                                                    apID += CType(a, ComboBox).Tag
+                                                    ' The variant ID is the tag labels' Tags (value
+                                                    ' ids) joined with no separator. Tags "A" and "B"
+                                                    ' give "AB", so different Tag sets can build the
+                                                    ' same ID. The duplicate check at save time
+                                                    ' catches that.
+                                                    apID &= a.Tag
                                                 End Sub)
 
                                     apt.ForEach(Sub(a)
-                                                    ' The description is the combo texts joined with ",
+                                                    ' The description is the tag texts joined with ",
                                                     ' ". "Red" and "Large" give "Red, Large"; the
                                                     ' separator is added after every combo except the
                                                     ' last.
-                                                    apAdd += CType(a, ComboBox).Text.Trim()
+                                                    apAdd += a.Text.Trim()
 
                                                     If apt.IndexOf(a) < apt.Count - 1 Then
                                                         apAdd += ", "
@@ -289,7 +290,7 @@ Partial Public Class MT_ITE_MAIN
 
                                                 End Sub)
 
-                                    .DGV1.Rows.Add(apID, apAdd)
+                                    .DGV1.Rows.Add(False, apID, apAdd)
                                 End Sub)
                 ' Link and unlink stay disabled after generating until Sub_ControlEnable turns
                 ' them back on.
@@ -362,6 +363,7 @@ Partial Public Class MT_ITE_MAIN
                                                                     End If
                                                                 End Sub)
 
+            Sub_StoredAttributes(DS.Tables(4))
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++ Load Image
             Dim ImageUrl As String = NullOK(DS.Tables(3).Rows(0)(0))
 
@@ -428,9 +430,9 @@ Partial Public Class MT_ITE_MAIN
                     .ForEach(Sub(aps)
                                  With Me
                                      ' Each table 0 row is the item number paired with one variant
-                                     ' ID from column 0.
+                                     ' ID from column 1.
                                      Var_DataSet.Tables(0).Rows.Add(p_num,
-                                                                    aps.Cells(0).Value.ToString()
+                                                                    aps.Cells(1).Value.ToString()
                                                                    )
                                  End With
                              End Sub)
@@ -439,7 +441,8 @@ Partial Public Class MT_ITE_MAIN
             .DGV2.Rows.Cast(Of DataGridViewRow).Where(Function(aps) Not aps.IsNewRow) _
             .ToList().ForEach(Sub(aps)
                                   Var_DataSet.Tables(1).Rows.Add(p_num,
-                                                                 aps.Cells(0).Value
+                                                                 aps.Cells(0).Value,
+                                                                 aps.Cells(1).Value
                                                                 )
                               End Sub)
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++ Insert Packaging
@@ -476,10 +479,11 @@ Partial Public Class MT_ITE_MAIN
             '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
             If .FLP.Controls.Count > 0 Then
                 Dim apLocation As String = ""
-                Dim apPicture As Control = .FLP.Controls.Cast(Of Control).Where(Function(X) TypeOf X Is PictureBox).Where(Function(apt) CType(apt, PictureBox).AccessibleName = "SHOW_PIC").FirstOrDefault()
+                Dim apPicture As Control = .FLP.Controls.Cast(Of Control).Where(Function(X) TypeOf X Is PictureBox).Where(Function(apt) apt.Controls.Count > 0).FirstOrDefault()
 
                 If Not IsNothing(apPicture) Then
-                    apLocation = System.IO.Path.GetFileName(TryCast(apPicture, PictureBox).ImageLocation)
+                    apLocation = System.IO.Path.GetFileName(TryCast(apPicture, PictureBox).ImageLocation.Replace("\", "/"))
+                    Var_DataSet.Tables(3).Rows.Add(p_num, apLocation, 1)
                 End If
 
                 ' Pictures come from the application's own File\IMG\MT_ITE_MAIN folder and
@@ -488,7 +492,7 @@ Partial Public Class MT_ITE_MAIN
                 Dim Loc_PathConFIG As String = Application.StartupPath & "\File\IMG\MT_ITE_MAIN"
                 My.Computer.FileSystem.GetFiles(Loc_PathConFIG,
                                                 FileIO.SearchOption.SearchTopLevelOnly,
-                                                ("*.jpg"), ("*.jpeg"), ("*.png"), ("*.bmp"), ("*.gif"), ("*.ico")).ToList() _
+                                                ("*.jpg"), ("*.jpeg"), ("*.png"), ("*.bmp"), ("*.gif"), ("*.ico")).Where(Function(apt) .FLP.Controls.ContainsKey(Path.GetFileNameWithoutExtension(apt))).ToList() _
                                                                     .ForEach(Sub(apt)
                                                                                  File.Copy(apt, Loc_Path & "\" & Path.GetFileName(apt), True)
                                                                              End Sub)

@@ -23,7 +23,8 @@ Partial Public Class MT_ITE_MAIN
             DGV1.Select()
 
             '/*Running query for link to DGV1*/
-            Dim var As List(Of DataGridViewRow) = DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells(10).Value = "ITEM_MAIN_LINK").ToList()
+            ' A row is meant for linking when the item look-up has put an item in its Item ID cell.
+            Dim var As List(Of DataGridViewRow) = DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothingOrEmptyString(r.Cells(10).Value)).ToList()
             ' P4 is built as a quoted, comma-separated list of the ID cells. For example, rows A1
             ' and B2 give 'A1','B2'. The procedure runs even when no row is marked, and then P4 is
             ' a single pair of quotes.
@@ -31,7 +32,11 @@ Partial Public Class MT_ITE_MAIN
                             "P1", p_num, _
                             "P2", UID, _
                             "P3", "ITEM_MAIN_LINK", _
-                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(0).Value).ToArray()) & "'")
+                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
+            ' The procedure only gets the codes, so the rows' other cells (from Option on, in
+            ' sm_ite_det's column order) are stored here.
+            Dim cols() As String = {"var_option", "tin_inventory", "var_barcode", "var_item_code", "dec_price", "tin_delivery", "dec_min_delivery", "dec_max_delivery", "var_item_id", "var_image"}
+            var.ForEach(Sub(r) UpdateTable("sm_ite_det", {"var_id", "=", p_num, "AND", "var_code", "=", r.Cells(1).Value}, cols.SelectMany(Function(c, i) {c, r.Cells(i + 2).Value}).ToArray()))
 
             '/*BIND IMAGE PATH PRODUCT*/
             dat_dest = NullOK(GetTable( _
@@ -89,23 +94,23 @@ Partial Public Class MT_ITE_MAIN
                                     ' height: a row 22 pixels high gives a 22 x 22 bitmap, so the
                                     ' aspect ratio is not kept. Any failure, such as a missing
                                     ' file or a file that is not an image, skips only that row.
-                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(12).Value))
+                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(11).Value))
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
-                                        Bitmap.Save(dat_dest & "\MT_ITE\thumb\" & r.Cells(12).Value)
+                                        Bitmap.Save((dat_dest & "\MT_ITE\thumb\" & r.Cells(11).Value).Replace("\", "/"))
                                     End Using
                                 Catch ex As Exception
                                 End Try
                             End Sub)
 
-                ' This copies every top-level file with these image extensions and overwrites
-                ' existing targets. Each failed copy is ignored on its own.
+                ' This copies every top-level file with these image extensions into thumb and keeps
+                ' the thumbnails made above. Each failed copy (an existing target too) is ignored.
                 My.Computer.FileSystem _
                      .GetFiles(dat_dest & "\MT_ITE", FileIO.SearchOption.SearchTopLevelOnly, "*.jpg", "*.jpeg", "*.png", "*.bmp", "*.gif", "*.ico") _
                      .ToList() _
                      .ForEach(Sub(r)
                                   Try
-                                      File.Copy(r, dat_dest & "\MT_ITE\thumb" & Path.GetFileName(r), True)
+                                      File.Copy(r, dat_dest & "\MT_ITE\thumb\" & Path.GetFileName(r), False)
                                   Catch ex As Exception
                                   End Try
                               End Sub)
@@ -133,14 +138,15 @@ Partial Public Class MT_ITE_MAIN
             DGV4.Select()
 
             '/*Running query for Unlink to DGV1*/
-            Dim var As List(Of DataGridViewRow) = DGV4.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells(10).Value = "ITEM_MAIN_UNLINK").ToList()
+            ' The rows to unlink are the ones ticked in DGV4's check column.
+            Dim var As List(Of DataGridViewRow) = DGV4.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells(0).Value)).ToList()
 
 
             ExecuteProcedue("AME_PRO_EXE_MT_ITE_MAIN_DEL_SP", _
                             "P1", p_num, _
                             "P2", UID, _
                             "P3", "ITEM_MAIN_UNLINK", _
-                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(0).Value).ToArray()) & "'")
+                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
 
             '/*BIND IMAGE PATH PRODUCT*/
             dat_dest = NullOK(GetTable( _
@@ -187,10 +193,10 @@ Partial Public Class MT_ITE_MAIN
                 var.ForEach(Sub(r)
                                 Try
 
-                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(12).Value))
+                                    Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(11).Value))
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
-                                        Bitmap.Save(dat_dest & "\MT_ITE\TEMPORARY\thumb\" & r.Cells(12).Value)
+                                        Bitmap.Save((dat_dest & "\MT_ITE\TEMPORARY\thumb\" & r.Cells(11).Value).Replace("\", "/"))
                                     End Using
 
                                 Catch ex As Exception
@@ -202,7 +208,7 @@ Partial Public Class MT_ITE_MAIN
                      .ToList() _
                      .ForEach(Sub(r)
                                   Try
-                                      File.Copy(r, dat_dest & "\MT_ITE\TEMPORARY\thumb" & Path.GetFileName(r), True)
+                                      File.Copy(r, dat_dest & "\MT_ITE\TEMPORARY\thumb\" & Path.GetFileName(r), False)
                                   Catch ex As Exception
                                   End Try
                               End Sub)
@@ -488,6 +494,7 @@ Partial Public Class MT_ITE_MAIN
         With New IE.SYS_IE(IE.SYS_IE.IMP_EXP.IMPORT, IE.SYS_IE.FORM_NAME.MT_ITE_MAIN, "item master")
             .Text = "Item Master"
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -499,6 +506,7 @@ Partial Public Class MT_ITE_MAIN
         With New IE.SYS_IE(IE.SYS_IE.IMP_EXP.EXPORT, IE.SYS_IE.FORM_NAME.MT_ITE_MAIN, "item master")
             .Text = "Item Master"
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -535,7 +543,7 @@ Partial Public Class MT_ITE_MAIN
                                                                                                                    c.Text = ""
                                                                                                                End Sub)
 
-        ' The result is read as at least six tables, indexes 0 to 5. Table 1 is not used here.
+        ' The result is read as at least six tables, indexes 0 to 5.
         dat_data = CustomClass.CustomModule.GetProcedure( _
                 "AME_PRO_LOAD_MT_ITE_MAIN", _
                 "P1", T_ID.Text.Trim, _
@@ -557,6 +565,8 @@ Partial Public Class MT_ITE_MAIN
                                                                                                                   CType(c, CustomLabelGenerator).Set_LabelValue = dat_data.Tables(0).Rows(0)(CType(c, CustomLabelGenerator).Get_LabelValue())
                                                                                                               End Sub)
 
+
+            dat_data.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) DGV2.Rows.Add(r.Item(0), r.Item(1)))
 
             ' Columns 3 to 6 go through CDec, so a null or non-numeric value there throws and
             ' stops the load.

@@ -40,6 +40,9 @@ Partial Public Class MT_ITE_MAIN
             CB.DataSource = DT1
             CB.ValueMember = "int_id"
             CB.DisplayMember = "var_name"
+            ' Under Mono a text that matches no value keeps the first value selected, which then
+            ' cannot be picked; no selection is left, as on Windows.
+            CB.SelectedIndex = -1
             CB.Text = TEMP_O
             CB.SelectAll()
         End If
@@ -99,9 +102,9 @@ Partial Public Class MT_ITE_MAIN
         Else
             ' Each option has its own panel named after its Tag; Tag 5 maps to FPL_5.
             FPL = SC1.Panel1.Controls("FPL_" & CB.Tag)
-            ' A label is added only when the option panel has none yet. Later selections for the
-            ' same option add nothing and do not regenerate products.
-            If IsNothingOrEmptyString(FPL.Controls.OfType(Of MyLable).FirstOrDefault) Then
+            ' A label is added only when the option panel has none for that value yet. Choosing
+            ' the same value again adds nothing and does not regenerate products.
+            If IsNothingOrEmptyString(FPL.Controls("L_OPTION_" & CB.SelectedValue)) Then
                 My_LB = New MyLable
                 ' The label is named and tagged by the selected value id, and MyKey holds the
                 ' option id.
@@ -265,11 +268,11 @@ Partial Public Class MT_ITE_MAIN
             'PROCESS
             DGV1_ROW = DGV1.Rows(DGV1.CurrentCell.RowIndex)
             ' Builds a quoted list of item IDs already used in the other DGV1 rows and in the
-            ' first column of DGV4. The current row is left out so its own item can still be
+            ' Item ID column of DGV4. The current row is left out so its own item can still be
             ' chosen. Rows A, current, C with X in DGV4 give 'A','C','X'. With nothing in either
             ' grid the result is '',''.
             DT_ALL_ID = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
-                        String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(0).Value)).Select(Function(X) X.Cells(0).Value).ToArray) & "'"
+                        String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(10).Value)).Select(Function(X) X.Cells(10).Value).ToArray) & "'"
             Dim FORM_SEARCH As New DIALOG : With FORM_SEARCH
                 .Pro_ProcedureName = "AME_PRO_DIALOG_MT_ITE_IN_MAIN"
                 .Pro_Param.Add(NullOK(DGV1_ROW.Cells("Item ID").Value))
@@ -393,7 +396,7 @@ Partial Public Class MT_ITE_MAIN
                 ' Same exclusion list as the Var_Button search: it holds the other rows of DGV1
                 ' plus DGV4, and never the current row.
                 DT_ID = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
-                            String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(0).Value)).Select(Function(X) X.Cells(0).Value).ToArray) & "'"
+                            String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(10).Value)).Select(Function(X) X.Cells(10).Value).ToArray) & "'"
                 ' Only the Item ID column opens the search popup. In any other column F12 moves to
                 ' the last row in the same column and stops.
                 Select Case TXT_GRID.Tag

@@ -62,6 +62,8 @@ Partial Public Class MT_ITE_MAIN
                             ' The picked item ID is written into the row of DGV1's current cell,
                             ' so a current cell must exist.
                             Dim rw As DataGridViewRow = DGV1.Rows(DGV1.CurrentCell.RowIndex)
+                            ' The text typed in the cell is committed first, so it cannot overwrite the pick.
+                            DGV1.EndEdit()
                             rw.Cells("Item ID").Value = .Cells(0).Value
                     End Select
                     F.Close()
@@ -78,7 +80,7 @@ Partial Public Class MT_ITE_MAIN
                               TypeOf (f) Is PictureBox) _
                               .ToList _
                               .ForEach(Sub(f As Control)
-                                           FLP.Controls.Remove(f)
+                                           f.Controls.Clear()
                                        End Sub)
         Dim LBL_THUMB As New Label
         LBL_THUMB.BackColor = Color.Red
@@ -169,11 +171,15 @@ Partial Public Class MT_ITE_MAIN
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     DGV1.Rows.Cast(Of DataGridViewRow) _
                                          .Where(Function(rw As DataGridViewRow) _
-                                         CBool(rw.Cells("CHK").Value)) _
+                                         CBool(rw.Cells("").Value)) _
                                          .ToList _
                                          .ForEach(Sub(rw As DataGridViewRow)
-                                                      Dim Entry_No As String = rw.Cells("Entry No").Value
-
+                                                      Dim Entry_No As String = rw.Cells("Option Code").Value
+                                                      ' Each checked variant gets its own copy, named by its code, in the
+                                                      ' image root's MT_ITE folder, where the link reads it from.
+                                                      rw.Cells("Image Path").Value = Entry_No & Path.GetExtension(.FileName)
+                                                      My.Computer.FileSystem.CopyFile(.FileName, AccessPAth & "\MT_ITE\" & Entry_No & Path.GetExtension(.FileName), True)
+                                                      rw.Cells("Image").Value = Image.FromFile(.FileName)
                                                   End Sub)
                     ' Attaching from the grid menu leaves link and unlink disabled.
                     B_LINK.Enabled = False
@@ -226,48 +232,55 @@ Partial Public Class MT_ITE_MAIN
             ElseIf sender Is CTMS_REMOVE Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
-
+                                 DGV1.Rows.Remove(rw)
                              End Sub)
             ElseIf sender Is CTMS_ATTRIBUTE Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
+                                 ' The option values (tags) the row was made of are stored as the
+                                 ' item's attributes, as the Add Item Attribute dialog stores one.
+                                 SC1.Panel1.Controls.OfType(Of FlowLayoutPanel).SelectMany(Function(p) p.Controls.OfType(Of MyLable)) _
+                                     .Where(Function(l) NullOK(rw.Cells("Option").Value).Split({", "}, StringSplitOptions.None).Contains(l.Text)).ToList() _
+                                     .ForEach(Sub(l) ExecuteProcedue("AME_PRO_EXE_MT_ITE_MAIN_DEL_SP", "P1", T_ID.Text.Trim, "P2", UID, "P3", "ITEM_MAIN_INSERT_ATTRIBUTE", "P4", l.MyKey & ";" & l.Text))
                              End Sub)
+                Sub_AddOrRemoveAttribute()
             ElseIf sender Is CTMS_TURN_ON Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
+                                 rw.Cells("Inventory").Value = True
                              End Sub)
             ElseIf sender Is CTMS_TURN_OFF Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
-
+                                 rw.Cells("Inventory").Value = False
                              End Sub)
             ElseIf sender Is CTMS_SET Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
-
+                                 rw.Cells("Delivery").Value = True
                              End Sub)
             ElseIf sender Is CTMS_SET_NOT Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(rw As DataGridViewRow) _
-                    CBool(rw.Cells("CHK").Value)) _
+                    CBool(rw.Cells("").Value)) _
                     .ToList _
                     .ForEach(Sub(rw As DataGridViewRow)
-
+                                 rw.Cells("Delivery").Value = False
                              End Sub)
             ElseIf sender Is CTMS_PRICE Then
                 Dim SHOW As New MT_ITE_MAIN_PRICE
@@ -275,10 +288,10 @@ Partial Public Class MT_ITE_MAIN
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
                         DGV1.Rows.Cast(Of DataGridViewRow) _
                             .Where(Function(rw As DataGridViewRow) _
-                            CBool(rw.Cells("CHK").Value)) _
+                            CBool(rw.Cells("").Value)) _
                             .ToList _
                             .ForEach(Sub(rw As DataGridViewRow)
-
+                                         rw.Cells("Price").Value = ToDouble(.T_PRICE.Text, Var_Decimal_Price)
                                      End Sub)
                     End If
                 End With
@@ -290,10 +303,11 @@ Partial Public Class MT_ITE_MAIN
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
                         DGV1.Rows.Cast(Of DataGridViewRow) _
                             .Where(Function(rw As DataGridViewRow) _
-                            CBool(rw.Cells("CHK").Value)) _
+                            CBool(rw.Cells("").Value)) _
                             .ToList _
                             .ForEach(Sub(rw As DataGridViewRow)
-
+                                         rw.Cells("Min Delivery").Value = ToDouble(.T_MIN.Text, .Param(0))
+                                         rw.Cells("Max Delivery").Value = ToDouble(.T_MAX.Text, .Param(0))
                                      End Sub)
                     End If
                 End With
@@ -343,6 +357,12 @@ Partial Public Class MT_ITE_MAIN
             Dim pic As PictureBox = CType(sender, PictureBox)
             IO.Directory.GetFiles(ThumbPath) _
                 .ToList.ForEach(Sub(SenderPic As String)
+                                    ' The working copy named after the picture opens in a window of its own.
+                                    If Path.GetFileNameWithoutExtension(SenderPic) = pic.Name Then
+                                        Dim VIEW As New Form With {.Text = pic.Name, .ClientSize = New Size(600, 600)}
+                                        VIEW.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = Image.FromFile(SenderPic.Replace("\", "/"))})
+                                        VIEW.ShowDialog()
+                                    End If
                                 End Sub)
         End If
     End Sub

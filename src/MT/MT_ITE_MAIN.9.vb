@@ -83,6 +83,21 @@ Partial Public Class MT_ITE_MAIN
     End Sub
 
     ''' <summary>
+    ''' The item's stored attributes (table 4 of ITEM_MAIN_ADD_REMOVE_ATTRIBUTE: option id, value id,
+    ''' value) become green tags on their option, whose box is shown again; the variants follow them.
+    ''' </summary>
+    Sub Sub_StoredAttributes(ByVal p_dt As DataTable)
+        SC1.Panel1.Controls.OfType(Of FlowLayoutPanel).ToList().ForEach(Sub(p) p.Controls.Clear())
+        For Each r As DataRow In p_dt.Rows
+            SC1.Panel1.Controls("C_OPT_" & r(0)).Visible = True
+            Dim LB As New MyLable With {.Name = "L_OPTION_" & r(1), .Tag = r(1), .MyKey = r(0), .MyMainID = T_ID.Text.Trim, .Text = r(2), .BackColor = Color.Green}
+            AddHandler LB.MyLabelClosedAndDelete, AddressOf Sub_GenerateProducts
+            SC1.Panel1.Controls("FPL_" & r(0)).Controls.Add(LB)
+        Next
+        Sub_GenerateProducts()
+    End Sub
+
+    ''' <summary>
     ''' The image column takes the load's column 12 as is; under Mono an image cell cannot format
     ''' DBNull, so it is shown as no image.
     ''' </summary>

@@ -6,14 +6,15 @@ Public Class MT_ITE_MAIN_OPTION
     Public Sub M_SAVE_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_CANCEL.Click
         If sender Is B_OK Then
             If InvalidComboBox(C_OPTION, "Invalid Item Attribute") = True Then
-                ' B_OK has DialogResult OK, so resetting it to None keeps the dialog open after an
-                ' invalid choice.
+                ' B_OK has no DialogResult of its own (under Mono setting OK closes the dialog at
+                ' once, even when reset to None here), so an invalid choice keeps the dialog open.
                 Me.DialogResult = DialogResult.None
                 Return
             End If
             ' P4 joins key and text with ";", the same format MyLable sends when deleting.
             ExecuteProcedue("AME_PRO_EXE_MT_ITE_MAIN_DEL_SP", "P1", Param, "P2", UID, "P3", "ITEM_MAIN_INSERT_ATTRIBUTE",
                              "P4", C_OPTION.Tag & ";" & C_OPTION.Text.Trim())
+            Me.DialogResult = DialogResult.OK
         Else
             Me.DialogResult = DialogResult.Cancel
         End If
