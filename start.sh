@@ -1,8 +1,10 @@
 #!/usr/bin/env bash
-# Starts the built program (build first with build.sh or `cd src && dotnet build`).
+# Builds and starts the program under Mono (Xvfb when there is no display).
 # Needs the local MariaDB with db/schema.sql loaded (mysql < db/schema.sql).
 set -e
-cd "$(dirname "$0")/src/bin/Debug/net48"
+cd "$(dirname "$0")"
+dotnet build src/App.vbproj -nologo -v q -clp:ErrorsOnly
+cd src/bin/Debug/net48
 export MONO_IOMAP=all
 if [ -z "$DISPLAY" ]; then
   exec xvfb-run -a mono App.exe "$@"

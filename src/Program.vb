@@ -5,8 +5,6 @@ Imports CustomClass.CustomModule
 ''' </summary>
 Module Program
     Sub Main()
-        UID = System.Configuration.ConfigurationManager.AppSettings("UID")
-
         ' Decimals of the system; 2 when the procedure returns no row.
         Login_SM = 2
         Dim dt As DataTable = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", "").Tables(0)

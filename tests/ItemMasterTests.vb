@@ -1,5 +1,4 @@
 ' Issue 4: the Item Master's jobs, run from the main window through the screen's own menu, buttons and handlers.
-Imports System.Reflection
 Imports CustomClass
 Imports CustomClass.CustomModule
 
@@ -14,10 +13,6 @@ Public Class ItemMasterTests
     Sub New()
         Clean()
         IO.Directory.CreateDirectory(Img)
-        ' The grid header paints File/IMG/ImageHeader.png from beside the running exe, here the test runner.
-        Dim hdr = IO.Path.Combine(Application.StartupPath, "File/IMG/ImageHeader.png")
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(hdr))
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "File/IMG/ImageHeader.png"), hdr, True)
         UI.Sql(Cfg & "INSERT INTO ame_mt_uom VALUES ('T4-UOM', 'T4 unit', 0), ('T4-UOX', '', 1);" &
                "INSERT INTO ame_mt_ite_gro VALUES ('T4-GRO', 'T4 group', 'MT-ITE-MAIN', 0), ('T4-GRP', 'T4 group 2', 'MT-ITE-MAIN', 0), ('T4-GRX', '', '', 1);" &
                "INSERT INTO sm_ite (var_id, var_name, var_groupid, var_uomid, var_prefix) VALUES ('T4-B1', 'B1', 'T4-GRO', 'T4-UOM', 'MT-ITE-MAIN'), ('T4-B2', 'B2', 'T4-GRP', 'T4-UOM', 'MT-ITE-MAIN')",
@@ -30,64 +25,31 @@ Public Class ItemMasterTests
     End Sub
 
     Private Sub Clean()
-        For Each t In {"sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite", "ame_mt_uom", "ame_mt_ite_gro"}
-            UI.Sql("DELETE FROM " & t & " WHERE var_id LIKE 'T4%'")
-        Next
+        UI.Delete("T4%", "sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite", "ame_mt_uom", "ame_mt_ite_gro")
         UI.Sql("DELETE FROM ame_sys_log WHERE var_key LIKE 'T4%'")
         If IO.Directory.Exists(Img) Then IO.Directory.Delete(Img, True)
-    End Sub
-
-    ' The program's start: the main window, then its "Item Master" menu item.
-    Private Shared Function Open() As MT.MT_ITE_MAIN
-        F = New MAIN_MENU
-        F.Show()
-        F.Controls.OfType(Of MenuStrip)().First().Items.Find("M_ITE_MAIN", True)(0).PerformClick()
-        Return F.MdiChildren.OfType(Of MT.MT_ITE_MAIN)().Single()
-    End Function
-
-    Private Shared Function C(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
-    Private Shared Sub Click(f As Form, name As String)
-        C(Of Button)(f, name).PerformClick()
-    End Sub
-
-    ' B_N from the position before the item, as the look-ups do.
-    Private Shared Sub Browse(f As MT.MT_ITE_MAIN, id As String)
-        ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", id)
-        f.B_N.PerformClick()
     End Sub
 
     ' New, then what a user fills: name, group, unit and a category box.
     Private Shared Sub Fill(f As MT.MT_ITE_MAIN, name As String)
         f.M_NEW.PerformClick()
         f.T_NAME_EN.Text = name
-        C(Of TextBox)(f, "T_GRO").Text = "T4-GRO"
+        UI.Ctl(Of TextBox)(f, "T_GRO").Text = "T4-GRO"
         f.T_UOM.Text = "T4-UOM"
-        C(Of CheckBox)(f, "K_TYP_11").Checked = True
-    End Sub
-
-    Private Shared Sub DoubleClickRow(g As DataGridView, row As Integer)
-        g.CurrentCell = g.Rows(row).Cells(0)
-        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(0, row)})
+        UI.Ctl(Of CheckBox)(f, "K_TYP_11").Checked = True
     End Sub
 
     ' A key as the message loop delivers it: pre-processing (command and dialog keys), then WM_KEYDOWN and, for Enter, WM_CHAR.
     Private Shared Sub Key(c As Control, k As Keys)
         For Each m In {Message.Create(c.Handle, &H100, CType(k, IntPtr), IntPtr.Zero), Message.Create(c.Handle, &H102, New IntPtr(13), IntPtr.Zero)}
             If c.IsDisposed Then Exit Sub
-            If c.PreProcessControlMessage(m) <> PreProcessControlState.MessageProcessed Then GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {m})
+            If c.PreProcessControlMessage(m) <> PreProcessControlState.MessageProcessed Then UI.Raise(c, "WndProc", m)
             If k <> Keys.Enter Then Exit Sub
         Next
     End Sub
 
-    Private Shared Function Col(sql As String) As String()
-        Return UI.Sql(sql).Rows.Cast(Of DataRow)().Select(Function(r) NullOK(r(0))).ToArray()
-    End Function
-
     Private Shared Function Logs() As String()
-        Return Col("SELECT CONCAT(var_action, ' ', var_key) FROM ame_sys_log WHERE var_module = 'MT_ITE_MAIN' AND var_key LIKE 'T4%' ORDER BY int_id")
+        Return UI.Col("SELECT CONCAT(var_action, ' ', var_key) FROM ame_sys_log WHERE var_module = 'MT_ITE_MAIN' AND var_key LIKE 'T4%' ORDER BY int_id")
     End Function
 
     Private Shared Function NextNo() As Object
@@ -97,11 +59,11 @@ Public Class ItemMasterTests
     <Fact>
     Sub NewClearsTheScreenForANewItem()
         UI.Run(Sub()
-            Dim f = Open()
-            Browse(f, "T4-B1")
+            Dim f = UI.ItemMaster()
+            UI.Browse(f, "T4-B1")
             f.M_NEW.PerformClick()
-            Assert.Equal({"***NEW***", "", "", ""}, {f.T_ID.Text, f.T_NAME_EN.Text, C(Of TextBox)(f, "T_GRO").Text, f.T_UOM.Text})
-            Assert.True(f.T_NAME_EN.Enabled And f.T_UOM.Enabled And C(Of ComboBox)(f, "C_PREFIX").Enabled And f.M_SAVE.Enabled)
+            Assert.Equal({"***NEW***", "", "", ""}, {f.T_ID.Text, f.T_NAME_EN.Text, UI.Ctl(Of TextBox)(f, "T_GRO").Text, f.T_UOM.Text})
+            Assert.True(f.T_NAME_EN.Enabled And f.T_UOM.Enabled And UI.Ctl(Of ComboBox)(f, "C_PREFIX").Enabled And f.M_SAVE.Enabled)
             Assert.False(f.M_DELETE.Enabled Or f.M_ATTACH.Enabled Or f.M_COPY.DropDownItems("M_COPY_1").Enabled)
         End Sub)
     End Sub
@@ -110,7 +72,7 @@ Public Class ItemMasterTests
     Sub SaveNewTakesThePrefixNumberOrTheTypedId()
         UI.Sql("INSERT INTO sm_ite (var_id) VALUES ('T4N-00001')")
         UI.Run(Sub()
-            Dim f = Open()
+            Dim f = UI.ItemMaster()
             Fill(f, "First")
             f.M_SAVE.PerformClick()
             Assert.Equal(1, NextNo())
@@ -128,9 +90,9 @@ Public Class ItemMasterTests
                 f.M_SAVE.PerformClick()
             Next
             Assert.Equal({"T4-TYPED|Typed|T4-GRO|T4-UOM|MT-ITE-MAIN|11|ADMIN", "T4N-00002|First|T4-GRO|T4-UOM|MT-ITE-MAIN|11|ADMIN", "T4N-00003|Second|T4-GRO|T4-UOM|MT-ITE-MAIN|11|ADMIN"},
-                         Col("SELECT CONCAT_WS('|', var_id, var_name, var_groupid, var_uomid, var_prefix, int_typ_det, var_create) FROM sm_ite WHERE var_create = 'ADMIN' AND var_id LIKE 'T4%' ORDER BY var_id"))
+                         UI.Col("SELECT CONCAT_WS('|', var_id, var_name, var_groupid, var_uomid, var_prefix, int_typ_det, var_create) FROM sm_ite WHERE var_create = 'ADMIN' AND var_id LIKE 'T4%' ORDER BY var_id"))
             Assert.Equal({"T4V1", "Color|Red", "Box|10|PCS|1|2|3|4|note"},
-                         Col("SELECT var_code FROM sm_ite_det WHERE var_id = 'T4N-00002' UNION ALL SELECT CONCAT_WS('|', var_key, var_value) FROM sm_ite_attr WHERE var_id = 'T4N-00002' UNION ALL" &
+                         UI.Col("SELECT var_code FROM sm_ite_det WHERE var_id = 'T4N-00002' UNION ALL SELECT CONCAT_WS('|', var_key, var_value) FROM sm_ite_attr WHERE var_id = 'T4N-00002' UNION ALL" &
                              " SELECT CONCAT_WS('|', var_key, var_value, var_uom, var_qty, var_weight, var_width, var_height, var_remark) FROM sm_ite_spec WHERE var_id = 'T4N-00002'"))
             Assert.Equal(4, NextNo())
             Assert.Equal({"Create T4N-00002", "Create T4N-00003", "Create T4-TYPED"}, Logs())
@@ -142,9 +104,9 @@ Public Class ItemMasterTests
     <Fact>
     Sub SaveChecksRefuseInTheirOrderAndWriteNothing()
         UI.Run(Sub()
-            Dim f = Open()
+            Dim f = UI.ItemMaster()
             Fill(f, "Refused")
-            Dim pfx = C(Of ComboBox)(f, "C_PREFIX"), gro = C(Of TextBox)(f, "T_GRO"), cat = C(Of CheckBox)(f, "K_TYP_11")
+            Dim pfx = UI.Ctl(Of ComboBox)(f, "C_PREFIX"), gro = UI.Ctl(Of TextBox)(f, "T_GRO"), cat = UI.Ctl(Of CheckBox)(f, "K_TYP_11")
             pfx.SelectedIndex = -1
             gro.Text = "T4-GRX"
             f.T_UOM.Text = ""
@@ -164,7 +126,7 @@ Public Class ItemMasterTests
             Assert.Equal({"Number Prefix is required.", "The Item Group T4-GRX does not exist.", "Unit of Measure is required.", "The Unit of Measure T4-UOX does not exist.",
                           "Please select a Category.", "Specific is required.", "Package is required.", "The item '' is already existed.", "Duplicate Item ID."}, UI.Messages)
             Assert.Equal({Color.Empty, Color.LightCoral, Color.LightCoral}, f.DGV1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Style.BackColor))
-            Assert.Empty(Col("SELECT var_id FROM sm_ite WHERE var_name = 'Refused'"))
+            Assert.Empty(UI.Col("SELECT var_id FROM sm_ite WHERE var_name = 'Refused'"))
             Assert.Equal(1, NextNo())
         End Sub)
     End Sub
@@ -173,18 +135,18 @@ Public Class ItemMasterTests
     Sub UpdateWritesTheLoadedItemOrRefusesWhenItIsGone()
         UI.Sql("INSERT INTO sm_ite_attr (var_id, var_key, var_value) VALUES ('T4-B1', 'Color', 'Red')")
         UI.Run(Sub()
-            Dim f = Open()
-            Browse(f, "T4-B1")
+            Dim f = UI.ItemMaster()
+            UI.Browse(f, "T4-B1")
             f.T_NAME_EN.Text = "Changed"
-            C(Of CheckBox)(f, "K_INC").Checked = True
-            C(Of CheckBox)(f, "K_TYP_12").Checked = True
+            UI.Ctl(Of CheckBox)(f, "K_INC").Checked = True
+            UI.Ctl(Of CheckBox)(f, "K_TYP_12").Checked = True
             f.DGV3.Rows.Add("Crate")
             f.M_SAVE.PerformClick()
-            Assert.Equal({"Changed|T4-GRO|T4-UOM|1|12|ADMIN|Crate|Red"}, Col("SELECT CONCAT_WS('|', var_name, var_groupid, var_uomid, tin_inactive, int_typ_det, var_modify," &
+            Assert.Equal({"Changed|T4-GRO|T4-UOM|1|12|ADMIN|Crate|Red"}, UI.Col("SELECT CONCAT_WS('|', var_name, var_groupid, var_uomid, tin_inactive, int_typ_det, var_modify," &
                          " (SELECT var_key FROM sm_ite_spec WHERE var_id = 'T4-B1'), (SELECT var_value FROM sm_ite_attr WHERE var_id = 'T4-B1')) FROM sm_ite WHERE var_id = 'T4-B1'"))
             UI.Sql("DELETE FROM sm_ite WHERE var_id = 'T4-B1'")
             f.M_SAVE.PerformClick()
-            Assert.Empty(Col("SELECT var_id FROM sm_ite WHERE var_id = 'T4-B1'"))
+            Assert.Empty(UI.Col("SELECT var_id FROM sm_ite WHERE var_id = 'T4-B1'"))
             Assert.Equal({"Update T4-B1"}, Logs())
             Assert.Equal({"The item T4-B1 has been updated.", "The item T4-B1 does not exist."}, UI.Messages)
         End Sub)
@@ -198,8 +160,8 @@ Public Class ItemMasterTests
         Using b As New Bitmap(2, 2) : b.Save(IO.Path.Combine(pics, "a.png"), Imaging.ImageFormat.Png) : End Using
         Dim rows = "SELECT COUNT(*) FROM (SELECT var_id FROM sm_ite UNION ALL SELECT var_id FROM sm_ite_det UNION ALL SELECT var_id FROM sm_ite_attr UNION ALL SELECT var_id FROM sm_ite_spec) T WHERE var_id = 'T4-B1'"
         UI.Run(Sub()
-            Dim f = Open()
-            Browse(f, "T4-B1")
+            Dim f = UI.ItemMaster()
+            UI.Browse(f, "T4-B1")
             UI.Answer("No")
             f.M_DELETE.PerformClick()
             Assert.Equal({"T4-B1", "4", "True"}, {f.T_ID.Text, UI.Scalar(rows).ToString(), IO.Directory.Exists(pics).ToString()})
@@ -209,7 +171,7 @@ Public Class ItemMasterTests
             Assert.Equal({"Delete T4-B1"}, Logs())
             Assert.Equal("The item T4-B1 has been deleted.", UI.Messages.Last())
         End Sub)
-        Assert.Equal({"T4-B2"}, Col("SELECT var_id FROM sm_ite WHERE var_id LIKE 'T4%'"))
+        Assert.Equal({"T4-B2"}, UI.Col("SELECT var_id FROM sm_ite WHERE var_id LIKE 'T4%'"))
     End Sub
 
     <Fact>
@@ -217,12 +179,12 @@ Public Class ItemMasterTests
         UI.Sql("DELETE FROM ame_sys_user_right WHERE var_uid = 'ADMIN' AND var_form = 'MT_ITE_MAIN' AND var_permission IN ('Create', 'Modify', 'Erase')")
         Try
             UI.Run(Sub()
-                Dim f = Open()
+                Dim f = UI.ItemMaster()
                 Fill(f, "No right")
                 f.M_SAVE.PerformClick()
-                Browse(f, "T4-B1")
+                UI.Browse(f, "T4-B1")
                 f.T_NAME_EN.Text = "No right"
-                C(Of CheckBox)(f, "K_TYP_11").Checked = True
+                UI.Ctl(Of CheckBox)(f, "K_TYP_11").Checked = True
                 f.M_SAVE.PerformClick()
                 UI.Answer("OK", "Yes")
                 f.M_DELETE.PerformClick()
@@ -231,7 +193,7 @@ Public Class ItemMasterTests
         Finally
             UI.Sql("INSERT IGNORE INTO ame_sys_user_right VALUES ('ADMIN', 'MT_ITE_MAIN', 'Create'), ('ADMIN', 'MT_ITE_MAIN', 'Modify'), ('ADMIN', 'MT_ITE_MAIN', 'Erase')")
         End Try
-        Assert.Equal({"B1", "B2"}, Col("SELECT var_name FROM sm_ite WHERE var_id LIKE 'T4%' ORDER BY var_id"))
+        Assert.Equal({"B1", "B2"}, UI.Col("SELECT var_name FROM sm_ite WHERE var_id LIKE 'T4%' ORDER BY var_id"))
         Assert.Equal(1, NextNo())
         Assert.Empty(Logs())
     End Sub
@@ -240,28 +202,28 @@ Public Class ItemMasterTests
     Sub BrowseMovesInIdOrderAndStaysAtEitherEnd()
         UI.Sql("UPDATE sm_ite SET tin_inactive = 1 WHERE var_id = 'T4-B2'; INSERT INTO sm_ite_det (var_id, var_code, tin_linked) VALUES ('T4-B1', 'T4V1', 1);" &
                "INSERT INTO sm_ite_spec (var_id, var_key, var_uom, var_remark) VALUES ('T4-B1', 'Box', 'PCS', 'r'); INSERT INTO sm_ite_attr (var_id, var_key, var_value) VALUES ('T4-B1', 'Color', 'Red')")
-        Dim ids = Col("SELECT var_id FROM sm_ite ORDER BY var_id")
+        Dim ids = UI.Col("SELECT var_id FROM sm_ite ORDER BY var_id")
         UI.Run(Sub()
-            Dim f = Open()
-            Dim inactive = C(Of CheckBox)(f, "K_INC"), gro = C(Of TextBox)(f, "T_GRO")
-            Click(f, "B_F")
-            Click(f, "B_P")
+            Dim f = UI.ItemMaster()
+            Dim inactive = UI.Ctl(Of CheckBox)(f, "K_INC"), gro = UI.Ctl(Of TextBox)(f, "T_GRO")
+            UI.Click(f, "B_F")
+            UI.Click(f, "B_P")
             Assert.Equal(ids.First(), f.T_ID.Text)
             Do While f.T_ID.Text <> "T4-B1"
                 Dim at = Array.IndexOf(ids, f.T_ID.Text)
-                Click(f, "B_N")
+                UI.Click(f, "B_N")
                 Assert.Equal(ids(at + 1), f.T_ID.Text)
             Loop
-            Assert.Equal({"B1", "T4-GRO", "T4-UOM", "MT-ITE-MAIN", "False"}, {f.T_NAME_EN.Text, gro.Text, f.T_UOM.Text, C(Of ComboBox)(f, "C_PREFIX").SelectedValue, inactive.Checked.ToString()})
+            Assert.Equal({"B1", "T4-GRO", "T4-UOM", "MT-ITE-MAIN", "False"}, {f.T_NAME_EN.Text, gro.Text, f.T_UOM.Text, UI.Ctl(Of ComboBox)(f, "C_PREFIX").SelectedValue, inactive.Checked.ToString()})
             Assert.Equal({"Color", "Red", "Box", "PCS", "r"}, {f.DGV2.Rows(0).Cells(0).Value, f.DGV2.Rows(0).Cells(1).Value, f.DGV3.Rows(0).Cells(0).Value, f.DGV3.Rows(0).Cells(2).Value, f.DGV3.Rows(0).Cells(7).Value})
             Assert.Equal("T4V1", f.DGV4.Rows.Cast(Of DataGridViewRow)().Single().Cells("Option Code").Value)
-            Click(f, "B_N")
+            UI.Click(f, "B_N")
             Assert.Equal({"T4-B2", "B2", "T4-GRP", "True"}, {f.T_ID.Text, f.T_NAME_EN.Text, gro.Text, inactive.Checked.ToString()})
             Assert.Equal(0, f.DGV2.RowCount + f.DGV3.RowCount - 2 + f.DGV4.RowCount)
-            Click(f, "B_P")
+            UI.Click(f, "B_P")
             Assert.Equal("T4-B1", f.T_ID.Text)
-            Click(f, "B_L")
-            Click(f, "B_N")
+            UI.Click(f, "B_L")
+            UI.Click(f, "B_N")
             Assert.Equal(ids.Last(), f.T_ID.Text)
         End Sub)
     End Sub
@@ -269,18 +231,18 @@ Public Class ItemMasterTests
     <Fact>
     Sub LookUpButtonsPutBackTheRowPickedInTheDialog()
         UI.Run(Sub()
-            Dim f = Open()
-            Dim gro = C(Of TextBox)(f, "T_GRO"), pfx = C(Of ComboBox)(f, "C_PREFIX")
+            Dim f = UI.ItemMaster()
+            Dim gro = UI.Ctl(Of TextBox)(f, "T_GRO"), pfx = UI.Ctl(Of ComboBox)(f, "C_PREFIX")
             Dim shown As String() = Nothing
             ' The box's text narrows the dialog's rows; the user double-clicks one.
             Dim pick = Sub(box As TextBox, text As String, button As String, row As Integer)
-                           box.Text = text
-                           UI.OnDialog(Of DIALOG)(Sub(d)
-                                                      shown = d.dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
-                                                      DoubleClickRow(d.dgv, row)
-                                                  End Sub)
-                           Click(f, button)
-                       End Sub
+                box.Text = text
+                UI.OnDialog(Of DIALOG)(Sub(d)
+                    shown = UI.Col(d.dgv)
+                    UI.DoubleClick(d.dgv, row)
+                End Sub)
+                UI.Click(f, button)
+            End Sub
             pick(f.T_ID, "T4-B", "B_ID", 1)
             Assert.Equal({"T4-B1", "T4-B2"}, shown)
             Assert.Equal({"T4-B2", "B2"}, {f.T_ID.Text, f.T_NAME_EN.Text})
@@ -297,7 +259,7 @@ Public Class ItemMasterTests
     <Fact>
     Sub EnterInTheBoxesOpensThePopUpToPickFrom()
         UI.Run(Sub()
-            Dim f = Open()
+            Dim f = UI.ItemMaster()
             Dim pop = Function() f.Controls.OfType(Of SHOW)().SingleOrDefault()
             f.M_NEW.PerformClick()
             f.T_UOM.Text = "T4-NONE"
@@ -307,11 +269,11 @@ Public Class ItemMasterTests
             f.T_UOM.Text = "T4 unit"
             Key(f.T_UOM, Keys.Enter)
             Assert.Equal("T4-UOM", f.T_UOM.Text)
-            Dim gro = C(Of TextBox)(f, "T_GRO")
+            Dim gro = UI.Ctl(Of TextBox)(f, "T_GRO")
             gro.Text = "T4 group"
             Key(gro, Keys.Enter)
             Assert.Equal(2, pop().DGV.RowCount)
-            DoubleClickRow(pop().DGV, 1)
+            UI.DoubleClick(pop().DGV, 1)
             Assert.Equal("T4-GRP", gro.Text)
             f.T_ID.Text = "T4-B"
             Key(f.T_ID, Keys.Enter)
@@ -326,7 +288,7 @@ Public Class ItemMasterTests
     <Fact>
     Sub CloseClosesTheScreen()
         UI.Run(Sub()
-            Dim f = Open()
+            Dim f = UI.ItemMaster()
             f.M_CLOSE.PerformClick()
             Assert.True(f.IsDisposed)
             Assert.Empty(CustomModule.F.MdiChildren)

@@ -1,5 +1,4 @@
 ' Tests of the shared library CustomClass against the live database. Every test works on its own 'T2-' rows.
-Imports System.Reflection
 Imports CustomClass
 
 Public Class LibraryTests
@@ -15,15 +14,9 @@ Public Class LibraryTests
     End Sub
 
     Private Shared Sub Clean()
-        UI.Sql("DELETE FROM sm_ite WHERE var_id LIKE 'T2-%'; DELETE FROM sm_ite_attr WHERE var_id LIKE 'T2-%';" &
-               "DELETE FROM sm_ite_spec WHERE var_id LIKE 'T2-%'; DELETE FROM ame_mt_ite WHERE var_id LIKE 'T2-%';" &
-               "DELETE FROM ame_mt_uom WHERE var_id LIKE 'T2-%'; DELETE FROM ame_mt_del_zone WHERE var_id LIKE 'T2-%';" &
-               "DELETE FROM ame_sys_prefix WHERE var_module_id LIKE 'T2-%'; DELETE FROM ame_sys_user_right WHERE var_form = 'T2-FORM'")
+        UI.Delete("T2-%", "sm_ite", "sm_ite_attr", "sm_ite_spec", "ame_mt_ite", "ame_mt_uom", "ame_mt_del_zone")
+        UI.Sql("DELETE FROM ame_sys_prefix WHERE var_module_id LIKE 'T2-%'; DELETE FROM ame_sys_user_right WHERE var_form = 'T2-FORM'")
     End Sub
-
-    Private Shared Function Column0(dt As DataTable) As String()
-        Return dt.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
-    End Function
 
     <Fact>
     Sub ProceduresTakeParametersAndReturnEveryResultSet()
@@ -50,47 +43,47 @@ Public Class LibraryTests
         UpdateTable("sm_ite", {"var_id", "=", "T2-W1"}, "var_groupid", "G'1")
         UpdateTable("sm_ite", {"var_id", "=", "T2-W2"}, {"var_groupid", "G2"})
         Assert.Equal({"T2-W1|O'Brien|G'1|0", "T2-W2|Plain|G2|1"},
-                     Column0(UI.Sql("SELECT CONCAT_WS('|', var_id, var_name, var_groupid, tin_inactive) FROM sm_ite WHERE var_id LIKE 'T2-W%' ORDER BY var_id")))
+                     UI.Col("SELECT CONCAT_WS('|', var_id, var_name, var_groupid, tin_inactive) FROM sm_ite WHERE var_id LIKE 'T2-W%' ORDER BY var_id"))
 
-        Assert.Equal({"T2-W2"}, Column0(GetTable("sm_ite", "var_id", "var_id", {"var_id", "LIKE", "T2-W%", "AND", "tin_inactive", "=", 1})))
-        Assert.Equal({"T2-W1", "T2-W2"}, Column0(GetTable("sm_ite", "var_id", "var_id", {"var_name", "=", "O'Brien", "OR", "var_id", "=", "T2-W2"})))
+        Assert.Equal({"T2-W2"}, UI.Col(GetTable("sm_ite", "var_id", "var_id", {"var_id", "LIKE", "T2-W%", "AND", "tin_inactive", "=", 1})))
+        Assert.Equal({"T2-W1", "T2-W2"}, UI.Col(GetTable("sm_ite", "var_id", "var_id", {"var_name", "=", "O'Brien", "OR", "var_id", "=", "T2-W2"})))
     End Sub
 
     <Fact>
     Sub ExistAndMyPermissionWarnOnlyWhenTheyShould()
         UI.Sql("INSERT INTO sm_ite (var_id) VALUES ('T2-E1'); INSERT INTO ame_sys_user_right VALUES (@p0, 'T2-FORM', 'Modify')", UID)
         UI.Run(Sub()
-                   UI.Answer("OK", "OK")
-                   Assert.True(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E1"}, {"item", "T2-E1"}, True))
-                   Assert.Equal({"The item T2-E1 is already used."}, UI.Messages)
-                   Assert.True(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E1"}, {"item", "T2-E1"}, False))
-                   Assert.False(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E9"}, {"item", "T2-E9"}, True))
-                   Assert.Single(UI.Messages)
+            UI.Answer("OK", "OK")
+            Assert.True(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E1"}, {"item", "T2-E1"}, True))
+            Assert.Equal({"The item T2-E1 is already used."}, UI.Messages)
+            Assert.True(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E1"}, {"item", "T2-E1"}, False))
+            Assert.False(Exist("sm_ite", "var_id", {"var_id", "=", "T2-E9"}, {"item", "T2-E9"}, True))
+            Assert.Single(UI.Messages)
 
-                   Assert.False(MyPermission(FrmRep.Form, Permission.Modify, "t2-form"))
-                   Assert.Single(UI.Messages)
-                   Assert.True(MyPermission(FrmRep.Form, Permission.Create, "t2-form"))
-                   Assert.Equal("You do not have the Create permission on T2-FORM.", UI.Messages.Last())
-               End Sub)
+            Assert.False(MyPermission(FrmRep.Form, Permission.Modify, "t2-form"))
+            Assert.Single(UI.Messages)
+            Assert.True(MyPermission(FrmRep.Form, Permission.Create, "t2-form"))
+            Assert.Equal("You do not have the Create permission on T2-FORM.", UI.Messages.Last())
+        End Sub)
     End Sub
 
     <Fact>
     Sub InvalidTextBoxDatabaseRefusesBlankUnknownAndInactiveEntries()
         UI.Sql("INSERT INTO ame_mt_uom VALUES ('T2-U1', 'T2 active', 0), ('T2-U2', 'T2 inactive', 1)")
         UI.Run(Sub()
-                   Dim tb As New TextBox
-                   Dim invalid = Function(text As String)
-                                     tb.Text = text
-                                     Return InvalidTextBoxDatabase(tb, {"Unit"}, "ame_mt_uom", "var_id",
-                                                                   "var_id", "=", tb.Text.Trim, "AND", "COALESCE(tin_inactive, 0)", "=", 0)
-                                 End Function
-                   UI.Answer("OK", "OK", "OK")
-                   Assert.True(invalid(" "))
-                   Assert.True(invalid("T2-U9"))
-                   Assert.True(invalid("T2-U2"))
-                   Assert.False(invalid(" T2-U1 "))
-                   Assert.Equal({"Unit is required.", "The Unit T2-U9 does not exist.", "The Unit T2-U2 does not exist."}, UI.Messages)
-               End Sub)
+            Dim tb As New TextBox
+            Dim invalid = Function(text As String)
+                tb.Text = text
+                Return InvalidTextBoxDatabase(tb, {"Unit"}, "ame_mt_uom", "var_id",
+                                              "var_id", "=", tb.Text.Trim, "AND", "COALESCE(tin_inactive, 0)", "=", 0)
+            End Function
+            UI.Answer("OK", "OK", "OK")
+            Assert.True(invalid(" "))
+            Assert.True(invalid("T2-U9"))
+            Assert.True(invalid("T2-U2"))
+            Assert.False(invalid(" T2-U1 "))
+            Assert.Equal({"Unit is required.", "The Unit T2-U9 does not exist.", "The Unit T2-U2 does not exist."}, UI.Messages)
+        End Sub)
     End Sub
 
     <Fact>
@@ -124,42 +117,40 @@ Public Class LibraryTests
         Dim cb As New MySql.Data.MySqlClient.MySqlCommandBuilder(da(1))
         da(1).Update(ds.Tables(1))
         Assert.Equal({"Length=5", "Width=3"},
-                     Column0(UI.Sql("SELECT CONCAT(var_key, '=', var_value) FROM sm_ite_spec WHERE var_id = 'T2-A1' ORDER BY int_id")))
+                     UI.Col("SELECT CONCAT(var_key, '=', var_value) FROM sm_ite_spec WHERE var_id = 'T2-A1' ORDER BY int_id"))
     End Sub
 
     <Fact>
     Sub LookupsListTheProcedureRowsAndDialogReturnsThePickedRow()
         UI.Sql("INSERT INTO ame_mt_del_zone VALUES ('T2-Z1', 'T2 one', 0), ('T2-Z2', 'T2 two', 0), ('T2-Z3', 'T2 three', 1)")
         UI.Run(Sub()
-                   Dim pick = Function(act As Action(Of DIALOG))
-                                  Dim d As New DIALOG With {.Pro_ProcedureName = "AME_PRO_DIALOG_MT_DEL_ZONE"}
-                                  d.Pro_Param.Add("T2-Z") : d.Pro_Param.Add("TRUE")
-                                  UI.OnDialog(Of DIALOG)(act)
-                                  UI.OnDialog(Of DIALOG)(Sub(open) open.DialogResult = DialogResult.Cancel) ' still open: no hang
-                                  Dim result = d.ShowDialog()
-                                  UI.Dialogs.Clear()
-                                  Assert.Equal(DialogResult.OK, result)
-                                  Assert.Equal(2, d.dgv.Rows.Count)
-                                  Return CStr(d.dgv.SelectedRows(0).Cells(0).Value)
-                              End Function
-                   ' Double-click on the second row, while the first is current.
-                   Assert.Equal("T2-Z2", pick(Sub(d) GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
-                                                         .Invoke(d.dgv, {New DataGridViewCellEventArgs(0, 1)})))
-                   ' Enter on the current (second) row.
-                   Assert.Equal("T2-Z2", pick(Sub(d)
-                                                  d.dgv.CurrentCell = d.dgv.Rows(1).Cells(0)
-                                                  GetType(DIALOG).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic) _
-                                                      .Invoke(d, {New Message(), Keys.Enter})
-                                              End Sub))
+            Dim pick = Function(act As Action(Of DIALOG))
+                Dim d As New DIALOG With {.Pro_ProcedureName = "AME_PRO_DIALOG_MT_DEL_ZONE"}
+                d.Pro_Param.Add("T2-Z") : d.Pro_Param.Add("TRUE")
+                UI.OnDialog(Of DIALOG)(act)
+                UI.OnDialog(Of DIALOG)(Sub(open) open.DialogResult = DialogResult.Cancel) ' still open: no hang
+                Dim result = d.ShowDialog()
+                UI.Dialogs.Clear()
+                Assert.Equal(DialogResult.OK, result)
+                Assert.Equal(2, d.dgv.Rows.Count)
+                Return CStr(d.dgv.SelectedRows(0).Cells(0).Value)
+            End Function
+            ' Double-click on the second row, while the first is current.
+            Assert.Equal("T2-Z2", pick(Sub(d) UI.Raise(d.dgv, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 1))))
+            ' Enter on the current (second) row.
+            Assert.Equal("T2-Z2", pick(Sub(d)
+                d.dgv.CurrentCell = d.dgv.Rows(1).Cells(0)
+                UI.Raise(d, "ProcessCmdKey", New Message(), Keys.Enter)
+            End Sub))
 
-                   Dim host As New Form
-                   host.Show()
-                   Dim s As New SHOW With {.TopLevel = False, .Pro_ProcedureName = "AME_PRO_DIALOG_MT_DEL_ZONE"}
-                   s.Pro_Param.Add("T2-Z") : s.Pro_Param.Add("TRUE")
-                   host.Controls.Add(s)
-                   s.Show()
-                   Dim grid = TryCast(s.Controls("dgv"), CustomDataGridView)
-                   Assert.Equal({"T2-Z1", "T2-Z2"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
-               End Sub)
+            Dim host As New Form
+            host.Show()
+            Dim s As New SHOW With {.TopLevel = False, .Pro_ProcedureName = "AME_PRO_DIALOG_MT_DEL_ZONE"}
+            s.Pro_Param.Add("T2-Z") : s.Pro_Param.Add("TRUE")
+            host.Controls.Add(s)
+            s.Show()
+            Dim grid = TryCast(s.Controls("dgv"), CustomDataGridView)
+            Assert.Equal({"T2-Z1", "T2-Z2"}, UI.Col(grid))
+        End Sub)
     End Sub
 End Class

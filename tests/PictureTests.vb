@@ -8,22 +8,19 @@ Public Class PictureTests
 
     Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "pic6-" & Guid.NewGuid().ToString("N"))
     Private Shared ReadOnly Work As String = Path.Combine(Application.StartupPath, "File/IMG/MT_ITE_MAIN")
-    Private Shared ReadOnly Header As String = Path.Combine(Application.StartupPath, "File/IMG/ImageHeader.png")
 
     ' IMG_PATH and ATTACH_PATH point at a fresh temp folder; items T6-A and T6-B are this class's rows.
     Sub New()
         Dispose()
         Directory.CreateDirectory(Root)
-        ' The screen paints File/IMG/ImageHeader.png next to the running exe: here the test runner.
-        Directory.CreateDirectory(Path.GetDirectoryName(Header))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "File/IMG/ImageHeader.png"), Header, True)
         UI.Sql("UPDATE ame_sys_config SET var_name = IF(var_id = 'IMG_PATH', @p0, @p1) WHERE var_id IN ('IMG_PATH', 'ATTACH_PATH');" &
                "INSERT INTO sm_ite (var_id, var_name, var_uomid, var_prefix, int_typ_det, tin_inactive) VALUES ('T6-A', 'A', 'PCS', 'MT-ITE-MAIN', 11, 0), ('T6-B', 'B', 'PCS', 'MT-ITE-MAIN', 11, 0)",
                Root, Root & "/att")
     End Sub
 
     Sub Dispose() Implements IDisposable.Dispose
-        UI.Sql("DELETE FROM sm_ite WHERE var_id LIKE 'T6-%'; DELETE FROM sm_ite_det WHERE var_id LIKE 'T6-%'; DELETE FROM sm_ite_thumb WHERE var_web_id LIKE 'T6-%';" &
+        UI.Delete("T6-%", "sm_ite", "sm_ite_det")
+        UI.Sql("DELETE FROM sm_ite_thumb WHERE var_web_id LIKE 'T6-%';" &
                "UPDATE ame_sys_config SET var_name = '' WHERE var_id IN ('IMG_PATH', 'ATTACH_PATH')")
         If Directory.Exists(Root) Then Directory.Delete(Root, True)
     End Sub
@@ -37,36 +34,20 @@ Public Class PictureTests
 
     ' Main window -> Item Master, browsed to T6-A, on the Picture tab.
     Private Shared Function Open() As MT.MT_ITE_MAIN
-        F = New MAIN_MENU
-        F.Show()
-        F.Controls.OfType(Of MenuStrip)().First().Items.Find("M_ITE_MAIN", True)(0).PerformClick()
-        Dim frm = F.MdiChildren.OfType(Of MT.MT_ITE_MAIN)().First()
-        Browse(frm, "T6-A")
-        CType(C(frm, "TC"), TabControl).SelectedTab = CType(C(frm, "TP2"), TabPage)
+        Dim frm = UI.ItemMaster()
+        UI.Browse(frm, "T6-A")
+        UI.Ctl(Of TabControl)(frm, "TC").SelectedTab = UI.Ctl(Of TabPage)(frm, "TP2")
         Return frm
     End Function
 
-    Private Shared Sub Browse(frm As MT.MT_ITE_MAIN, id As String)
-        ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", id)
-        frm.B_N.PerformClick()
-    End Sub
-
     ' Ticks the category box and saves.
     Private Shared Sub Save(frm As MT.MT_ITE_MAIN)
-        C(frm, "GB1").Controls.OfType(Of CheckBox)().First(Function(k) CStr(k.Tag) = "11").Checked = True
+        UI.Ctl(Of Control)(frm, "GB1").Controls.OfType(Of CheckBox)().First(Function(k) CStr(k.Tag) = "11").Checked = True
         frm.M_SAVE.PerformClick()
     End Sub
 
-    Private Shared Function C(frm As Form, name As String) As Control
-        Return frm.Controls.Find(name, True)(0)
-    End Function
-
-    Private Shared Sub Click(frm As Form, name As String)
-        CType(C(frm, name), Button).PerformClick()
-    End Sub
-
     Private Shared Function Pics(frm As Form) As List(Of PictureBox)
-        Return C(frm, "FLP").Controls.OfType(Of PictureBox)().ToList()
+        Return UI.Ctl(Of Control)(frm, "FLP").Controls.OfType(Of PictureBox)().ToList()
     End Function
 
     Private Shared Function Names(frm As Form, Optional tagged As Boolean = False) As String()
@@ -84,25 +65,16 @@ Public Class PictureTests
         Using st = File.OpenRead(If(TypeOf p Is PictureBox, p.ImageLocation, p)), b = Image.FromStream(st) : Return b.Width : End Using
     End Function
 
-    ' Answers the next file dialog (Mono's managed DialogForm) by typing the files into its name box and pressing Open.
-    Private Shared Sub PickFiles(ParamArray files() As String)
-        UI.Dialogs.Enqueue(Function(f)
-                               If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Return False
-                               f.Controls.OfType(Of ComboBox)().First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = String.Join(" ", files.Select(Function(x) """" & x & """"))
-                               CType(f.AcceptButton, Button).PerformClick()
-                               Return True
-                           End Function)
-    End Sub
-
+    ' B_ATTACH, the files typed (quoted) into its file dialog.
     Private Shared Sub Attach(frm As Form, ParamArray files() As String)
-        PickFiles(files)
-        Click(frm, "B_ATTACH")
+        UI.OnFileDialog(String.Join(" ", files.Select(Function(x) """" & x & """")), "Open")
+        UI.Click(frm, "B_ATTACH")
     End Sub
 
     ' Right-click on the picture (the message the window system sends), then its menu's "Main Thumbnail".
     Private Shared Sub MainThumbnail(pic As PictureBox)
         Dim pt = pic.PointToScreen(New Point(5, 5))
-        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pic, {Message.Create(pic.Handle, &H7B, pic.Handle, New IntPtr(pt.Y << 16 Or pt.X))})
+        UI.Raise(pic, "WndProc", Message.Create(pic.Handle, &H7B, pic.Handle, New IntPtr(pt.Y << 16 Or pt.X)))
         pic.ContextMenuStrip.Items(0).PerformClick()
     End Sub
 
@@ -131,13 +103,13 @@ Public Class PictureTests
             Dim frm = Open()
             Attach(frm, Png("in/a.png"), Png("in/b.png"), Png("in/c.png"))
             frm.Pic_Click(Pics(frm)(1), EventArgs.Empty)
-            Assert.True(C(frm, "B_REMOVE").Enabled)
-            Click(frm, "B_REMOVE")
+            Assert.True(UI.Ctl(Of Control)(frm, "B_REMOVE").Enabled)
+            UI.Click(frm, "B_REMOVE")
             Assert.Equal({"00001", "00003"}, Names(frm))
             frm.Pic_Click(Pics(frm)(0), EventArgs.Empty)
             frm.Form_KeyDown(frm, New KeyEventArgs(Keys.Delete))
             Assert.Equal({"00003"}, Names(frm))
-            Click(frm, "B_REMOVE_ALL")
+            UI.Click(frm, "B_REMOVE_ALL")
             Assert.Empty(Pics(frm))
             Assert.Empty(Files(Work))
         End Sub)
@@ -161,18 +133,18 @@ Public Class PictureTests
             Attach(frm, Png("in/a.png"), Png("in/b.png"), Png("in/c.png"))
             MainThumbnail(Pics(frm)(1))
             frm.Pic_Click(Pics(frm)(2), EventArgs.Empty)
-            Click(frm, "B_REMOVE")
+            UI.Click(frm, "B_REMOVE")
             Save(frm)
-            Browse(frm, "T6-B")
+            UI.Browse(frm, "T6-B")
             Assert.Empty(Pics(frm))
             Attach(frm, Png("in/d.png", 12))
             Save(frm)
             Assert.Equal({"00001.png", "00002.png"}, Files("product/T6-A"))
             Assert.Equal({"00001.png"}, Files("product/T6-B"))
-            Browse(frm, "T6-A")
+            UI.Browse(frm, "T6-A")
             Assert.Equal({"00001", "00002"}, Names(frm))
             Assert.Equal({"00002"}, Names(frm, True))
-            Browse(frm, "T6-B")
+            UI.Browse(frm, "T6-B")
             Assert.Equal({"00001"}, Names(frm, True))
             Assert.Equal(12, Width(Pics(frm)(0)))
         End Sub)
@@ -183,14 +155,14 @@ Public Class PictureTests
         UI.Run(Sub()
             Dim frm = Open()
             Png("MT_ITE/T6C1.png", 40)
-            Dim dgv1 = CType(C(frm, "DGV1"), DataGridView), dgv4 = CType(C(frm, "DGV4"), DataGridView)
+            Dim dgv1 = UI.Ctl(Of DataGridView)(frm, "DGV1"), dgv4 = UI.Ctl(Of DataGridView)(frm, "DGV4")
             dgv1.Rows.Add(False, "T6C1", "Red", False, "", "", 0, False, 0, 0, "ITE-001", "T6C1.png")
             Dim h = dgv1.Rows(0).Height
-            frm.Event_MenuClick(C(frm, "B_LINK"), EventArgs.Empty)
+            frm.Event_MenuClick(UI.Ctl(Of Control)(frm, "B_LINK"), EventArgs.Empty)
             Assert.Equal(h, Width(Path.Combine(Root, "MT_ITE/thumb/T6C1.png")))
             Assert.Equal({"T6C1.png"}, Files("MT_ITE"))
             dgv4.Rows(0).Cells(0).Value = True
-            frm.Event_MenuClick(C(frm, "B_UNLINK"), EventArgs.Empty)
+            frm.Event_MenuClick(UI.Ctl(Of Control)(frm, "B_UNLINK"), EventArgs.Empty)
             Assert.Equal(h, Width(Path.Combine(Root, "MT_ITE/TEMPORARY/thumb/T6C1.png")))
         End Sub)
     End Sub
@@ -201,12 +173,10 @@ Public Class PictureTests
             Dim frm = Open()
             Attach(frm, Png("in/a.png"), Png("in/b.png", 12))
             Dim shown As Image = Nothing
-            UI.Dialogs.Enqueue(Function(f)
-                                   If Not f.Visible OrElse Not f.Controls.OfType(Of PictureBox)().Any() Then Return False
-                                   shown = f.Controls.OfType(Of PictureBox)().First().Image
-                                   f.Close()
-                                   Return True
-                               End Function)
+            UI.OnDialog(Of Form)(Sub(f)
+                shown = f.Controls.OfType(Of PictureBox)().First().Image
+                f.Close()
+            End Sub, Function(f) f.Controls.OfType(Of PictureBox)().Any())
             frm.Pic_DoubleClick(Pics(frm)(1), New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
             Assert.Equal(12, shown.Width)
         End Sub)
@@ -216,12 +186,12 @@ Public Class PictureTests
     Sub LastColumnHeadersShowTheHeaderImage()
         UI.Run(Sub()
             Dim frm = Open()
-            CType(C(frm, "TC"), TabControl).SelectedTab = CType(C(frm, "TP1"), TabPage)
-            Dim img = New Bitmap(Header)
+            UI.Ctl(Of TabControl)(frm, "TC").SelectedTab = UI.Ctl(Of TabPage)(frm, "TP1")
+            Dim img = New Bitmap(Path.Combine(Application.StartupPath, "File/IMG/ImageHeader.png"))
             Dim p = Enumerable.Range(0, 576).Select(Function(i) New Point(i Mod 24, i \ 24)).First(Function(q) img.GetPixel(q.X, q.Y).A = 255)
             For Each name In {"DGV1", "DGV4"}
-                Dim dgv = CType(C(frm, name), DataGridView)
-                CType(C(frm, "TC1"), TabControl).SelectedTab = CType(dgv.Parent, TabPage)
+                Dim dgv = UI.Ctl(Of DataGridView)(frm, name)
+                UI.Ctl(Of TabControl)(frm, "TC1").SelectedTab = CType(dgv.Parent, TabPage)
                 Dim r = dgv.GetCellDisplayRectangle(dgv.ColumnCount - 1, -1, False)
                 Dim shot As New Bitmap(dgv.Width, dgv.Height)
                 dgv.DrawToBitmap(shot, New Rectangle(0, 0, dgv.Width, dgv.Height))
@@ -235,20 +205,20 @@ Public Class PictureTests
         UI.Run(Sub()
             Dim frm = Open()
             Dim listed As String() = Nothing
-            UI.OnDialog(Of MT.MT_UPLOAD)(Sub(d) d.BeginInvoke(Sub() Click(d, "B_ADD")))
-            PickFiles(Png("in/doc.png"))
+            UI.OnDialog(Of MT.MT_UPLOAD)(Sub(d) UI.Click(d, "B_ADD"))
+            UI.OnFileDialog("""" & Png("in/doc.png") & """", "Open")
             UI.OnDialog(Of MT.MT_UPLOAD)(Sub(d)
-                                             listed = CType(C(d, "LB_FILE"), ListBox).Items.Cast(Of String)().ToArray()
-                                             d.Close()
-                                         End Sub)
+                listed = UI.Ctl(Of ListBox)(d, "LB_FILE").Items.Cast(Of String)().ToArray()
+                d.Close()
+            End Sub)
             Assert.False(frm.M_ATTACH.Checked)
             frm.M_ATTACH.PerformClick()
             Assert.Equal({"doc.png"}, listed)
             Assert.Equal({"doc.png"}, Files("att/MT_ITE_MAIN/T6-A"))
             Assert.True(frm.M_ATTACH.Checked)
-            Browse(frm, "T6-B")
+            UI.Browse(frm, "T6-B")
             Assert.False(frm.M_ATTACH.Checked)
-            Browse(frm, "T6-A")
+            UI.Browse(frm, "T6-A")
             Assert.True(frm.M_ATTACH.Checked)
         End Sub)
     End Sub

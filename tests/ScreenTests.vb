@@ -3,38 +3,27 @@ Imports CustomClass.CustomModule
 
 Public Class ScreenTests
 
-    Private Shared Sub Click(item As String)
-        F.MainMenuStrip.Items(item).PerformClick()
-    End Sub
-
-    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
     <Fact>
     Sub ItemMasterShowsEveryOptionAndType()
         UI.Run(Sub()
-                   F = New MAIN_MENU
-                   F.Show()
-                   Click("M_ITE_MAIN")
-                   Dim ite = F.MdiChildren.Single()
-                   Assert.IsType(Of MT.MT_ITE_MAIN)(ite)
-                   Assert.True(ite.Visible)
-                   For Each r As DataRow In UI.Sql("SELECT tin_id, var_name FROM sm_opt").Rows
-                       Assert.Equal(CStr(r(1)), Find(Of Label)(ite, "L_" & r(0)).Text)
-                       Assert.True(Find(Of ComboBox)(ite, "C_OPT_" & r(0)).Visible)
-                       Assert.Equal("Add", Find(Of LinkLabel)(ite, "LL_" & r(0)).Text)
-                   Next
-                   For Each r As DataRow In UI.Sql("SELECT tin_id, var_name FROM sm_typ").Rows
-                       Assert.Equal(CStr(r(1)), Find(Of CheckBox)(ite, "K_TYP_" & r(0)).Text)
-                   Next
-                   Assert.Equal("Color", ite.Controls.Find("L_1", True).Single().Text)
-                   Assert.Equal("Raw Material", ite.Controls.Find("K_TYP_12", True).Single().Text)
+            Dim ite = UI.ItemMaster()
+            Assert.IsType(Of MT.MT_ITE_MAIN)(ite)
+            Assert.True(ite.Visible)
+            For Each r As DataRow In UI.Sql("SELECT tin_id, var_name FROM sm_opt").Rows
+                Assert.Equal(CStr(r(1)), UI.Ctl(Of Label)(ite, "L_" & r(0)).Text)
+                Assert.True(UI.Ctl(Of ComboBox)(ite, "C_OPT_" & r(0)).Visible)
+                Assert.Equal("Add", UI.Ctl(Of LinkLabel)(ite, "LL_" & r(0)).Text)
+            Next
+            For Each r As DataRow In UI.Sql("SELECT tin_id, var_name FROM sm_typ").Rows
+                Assert.Equal(CStr(r(1)), UI.Ctl(Of CheckBox)(ite, "K_TYP_" & r(0)).Text)
+            Next
+            Assert.Equal("Color", ite.Controls.Find("L_1", True).Single().Text)
+            Assert.Equal("Raw Material", ite.Controls.Find("K_TYP_12", True).Single().Text)
 
-                   ' A second click brings the open window to the front instead of opening another.
-                   Click("M_ITE_MAIN")
-                   Assert.Same(ite, F.MdiChildren.Single())
-               End Sub)
+            ' A second click brings the open window to the front instead of opening another.
+            UI.Click(F, "M_ITE_MAIN")
+            Assert.Same(ite, F.MdiChildren.Single())
+        End Sub)
     End Sub
 
     <Fact>
@@ -43,15 +32,14 @@ Public Class ScreenTests
         Try
             Dim cla As Boolean = False, iss As Boolean = True
             UI.Run(Sub()
-                       F = New MAIN_MENU
-                       F.Show()
-                       UI.OnDialog(Of MT.FL_SET)(Sub(d)
-                                                     cla = Find(Of CheckBox)(d, "K_CLA").Checked
-                                                     iss = Find(Of CheckBox)(d, "K_ISS").Checked
-                                                     d.Close()
-                                                 End Sub)
-                       Click("M_FL_SET")
-                   End Sub)
+                UI.Start()
+                UI.OnDialog(Of MT.FL_SET)(Sub(d)
+                    cla = UI.Ctl(Of CheckBox)(d, "K_CLA").Checked
+                    iss = UI.Ctl(Of CheckBox)(d, "K_ISS").Checked
+                    d.Close()
+                End Sub)
+                UI.Click(F, "M_FL_SET")
+            End Sub)
             Assert.True(cla)
             Assert.False(iss)
         Finally
@@ -65,16 +53,15 @@ Public Class ScreenTests
         Try
             Dim shown As String() = Nothing
             UI.Run(Sub()
-                       F = New MAIN_MENU
-                       F.Show()
-                       UI.OnDialog(Of MT.FL_COST_SET)(Sub(d)
-                                                          shown = Find(Of DataGridView)(d, "DGV2").Rows.Cast(Of DataGridViewRow)() _
-                                                              .Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
-                                                          d.Close()
-                                                      End Sub)
-                       Click("M_FL_COST_SET")
-                   End Sub)
-            Dim stored = UI.Sql("SELECT var_name FROM ame_sys_add_cost ORDER BY var_id").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+                UI.Start()
+                UI.OnDialog(Of MT.FL_COST_SET)(Sub(d)
+                    shown = UI.Ctl(Of DataGridView)(d, "DGV2").Rows.Cast(Of DataGridViewRow)() _
+                        .Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
+                    d.Close()
+                End Sub)
+                UI.Click(F, "M_FL_COST_SET")
+            End Sub)
+            Dim stored = UI.Col("SELECT var_name FROM ame_sys_add_cost ORDER BY var_id")
             Assert.Contains("T3 Handling", stored)
             Assert.Equal(stored, shown)
         Finally

@@ -35,46 +35,27 @@ Public Class SettingsTests
         Return CStr(UI.Scalar("SELECT CONCAT(c.var_name, '|', a.var_name) FROM ame_sys_add_cost c JOIN ame_sys_def_acc a ON a.var_id = CONCAT('COGS-', c.var_id) WHERE c.var_id = @p0", id))
     End Function
 
-    Private Shared Function Ctl(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
-    ' Clicks a button or an item of the form's menu MAIN.
-    Private Shared Sub Click(f As Form, name As String)
-        Dim b = f.Controls.Find(name, True)
-        If b.Length > 0 Then CType(b(0), Button).PerformClick() Else CType(Ctl(Of MenuStrip)(f, "MAIN").Items(name), ToolStripMenuItem).PerformClick()
-    End Sub
-
     ' A user's click on a check box: it takes the focus, then changes.
     Private Shared Sub Tick(f As Form, name As String, value As Boolean)
-        Dim k = Ctl(Of CheckBox)(f, name)
+        Dim k = UI.Ctl(Of CheckBox)(f, name)
         k.Focus()
         k.Checked = value
     End Sub
 
     Private Shared Sub Rename(d As Form, id As Integer, name As String)
-        Ctl(Of DataGridView)(d, "DGV2").Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = id).Cells(1).Value = name
+        UI.Ctl(Of DataGridView)(d, "DGV2").Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = id).Cells(1).Value = name
     End Sub
 
-    ' Opens the screen from the main window's menu and runs act on it once it is up (posted, so that the
-    ' message boxes it raises get answered). A screen act leaves open is closed with "No".
+    ' Opens the screen from the main window's menu and runs act on it once it is up. A screen act leaves open is closed with "No".
     Private Shared Sub Open(Of T As Form)(menu As String, act As Action(Of T))
-        Dim err As Exception = Nothing
-        UI.OnDialog(Of T)(Sub(d) d.BeginInvoke(Sub()
+        UI.OnDialog(Of T)(Sub(d)
             Try
                 act(d)
-            Catch ex As Exception
-                err = ex
+            Finally
+                If d.Visible AndAlso d.DialogResult = DialogResult.None Then UI.Answer("No") : d.Close()
             End Try
-            If d.Visible AndAlso d.DialogResult = DialogResult.None Then UI.Answer("No") : d.Close()
-        End Sub))
-        Click(F, menu)
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
-
-    Private Shared Sub Start()
-        F = New MAIN_MENU
-        F.Show()
+        End Sub)
+        UI.Click(F, menu)
     End Sub
 
     <Fact>
@@ -82,8 +63,8 @@ Public Class SettingsTests
         UI.Sql("UPDATE ame_sys_config SET var_name = 'TRUE' WHERE var_id IN ('POST_ONE_TIME', 'RECEIVE', 'LOT_NUMBER', 'USAGE_SAVE', 'PURCHASE_POST')")
         Dim shown As String() = Nothing
         UI.Run(Sub()
-            Start()
-            Open(Of MT.FL_SET)("M_FL_SET", Sub(d) shown = Boxes.Select(Function(b) UCase(Ctl(Of CheckBox)(d, b).Checked.ToString())).ToArray())
+            UI.Start()
+            Open(Of MT.FL_SET)("M_FL_SET", Sub(d) shown = Boxes.Select(Function(b) UCase(UI.Ctl(Of CheckBox)(d, b).Checked.ToString())).ToArray())
         End Sub)
         Assert.Equal(Stored(), shown)
         Assert.Equal(5, shown.Count(Function(v) v = "TRUE"))
@@ -94,14 +75,14 @@ Public Class SettingsTests
         UI.Sql("UPDATE ame_sys_config SET var_desc = '12.5' WHERE var_id = 'DEFAULT_VAT'")
         Dim a = {True, False, True, False, True, False, False, True, True, False, True, False, True}
         UI.Run(Sub()
-            Start()
+            UI.Start()
             Dim ite As New MT.MT_ITE With {.MdiParent = F}
             ite.Show()
             ' The pattern, then its opposite (multiple currency stays off).
             For Each p In {a, a.Select(Function(v, i) i <> 6 And Not v).ToArray()}
                 Open(Of MT.FL_SET)("M_FL_SET", Sub(d)
                     For i = 0 To 12 : Tick(d, Boxes(i), p(i)) : Next
-                    Click(d, "B_OK")
+                    UI.Click(d, "B_OK")
                 End Sub)
                 Assert.Equal(p.Select(Function(v) UCase(v.ToString())), Stored())
                 Assert.Equal(If(p(8), 12.5, 0), System_DefaultVAT)
@@ -115,15 +96,15 @@ Public Class SettingsTests
     <Fact>
     Sub MultipleCurrencyWarnsAndStoresTheHomeCurrency()
         UI.Run(Sub()
-            Start()
-            Click(F, "M_ITE_MAIN")
+            UI.Start()
+            UI.Click(F, "M_ITE_MAIN")
             Assert.Single(F.MdiChildren)
             Open(Of MT.FL_SET)("M_FL_SET", Sub(d)
-                Dim t = Ctl(Of TextBox)(d, "T_CUR")
+                Dim t = UI.Ctl(Of TextBox)(d, "T_CUR")
                 UI.Answer("No")
                 Tick(d, "K_CUR", True)
                 Assert.StartsWith("You're about to turn on multiple currencies.", UI.Messages.Single())
-                Assert.False(Ctl(Of CheckBox)(d, "K_CUR").Checked Or t.Enabled)
+                Assert.False(UI.Ctl(Of CheckBox)(d, "K_CUR").Checked Or t.Enabled)
                 UI.Answer("Yes")
                 Tick(d, "K_CUR", True)
                 Assert.True(t.Enabled)
@@ -134,14 +115,14 @@ Public Class SettingsTests
                     l.dgv.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "T8A").Selected = True
                     l.DialogResult = DialogResult.OK
                 End Sub)
-                Click(d, "B_CUR")
+                UI.Click(d, "B_CUR")
                 Assert.Equal("T8A", t.Text)
-                Click(d, "B_OK")
+                UI.Click(d, "B_OK")
             End Sub)
             Assert.Empty(F.MdiChildren)
             Open(Of MT.FL_SET)("M_FL_SET", Sub(d)
-                Assert.False(Ctl(Of CheckBox)(d, "K_CUR").Enabled Or Ctl(Of TextBox)(d, "T_CUR").Visible)
-                Assert.Equal("Your home currency is: T8 Active (T8A)", Ctl(Of Label)(d, "L_CUR").Text)
+                Assert.False(UI.Ctl(Of CheckBox)(d, "K_CUR").Enabled Or UI.Ctl(Of TextBox)(d, "T_CUR").Visible)
+                Assert.Equal("Your home currency is: T8 Active (T8A)", UI.Ctl(Of Label)(d, "L_CUR").Text)
             End Sub)
         End Sub)
         Assert.Equal("TRUE", Stored()(6))
@@ -152,18 +133,18 @@ Public Class SettingsTests
     Sub AdvancedSettingRefusesWithoutEditRightAndWithUnknownOrInactiveCurrency()
         UI.Sql("DELETE FROM ame_sys_user_right WHERE var_uid = @p0 AND var_form = 'FL_SET' AND var_permission = 'Edit'", UID)
         UI.Run(Sub()
-            Start()
+            UI.Start()
             Open(Of MT.FL_SET)("M_FL_SET", Sub(d)
                 Tick(d, "K_TAX", True)
-                Click(d, "B_OK")
+                UI.Click(d, "B_OK")
                 Assert.Equal({"You do not have the Edit permission on FL_SET."}, UI.Messages)
                 Assert.True(d.Visible And d.DialogResult = DialogResult.None)
                 UI.Sql("INSERT INTO ame_sys_user_right VALUES (@p0, 'FL_SET', 'Edit')", UID)
                 UI.Answer("Yes")
                 Tick(d, "K_CUR", True)
                 For Each c In {"T8X", "T8I"}
-                    Ctl(Of TextBox)(d, "T_CUR").Text = c
-                    Click(d, "B_OK")
+                    UI.Ctl(Of TextBox)(d, "T_CUR").Text = c
+                    UI.Click(d, "B_OK")
                     Assert.Equal("The Currency " & c & " does not exist.", UI.Messages.Last())
                     Assert.True(d.Visible And d.DialogResult = DialogResult.None)
                 Next
@@ -176,12 +157,12 @@ Public Class SettingsTests
     <Fact>
     Sub AdvancedSettingAsksToSaveOnClose()
         UI.Run(Sub()
-            Start()
+            UI.Start()
             For Each reply In {"Cancel", "No", "Yes"}
                 Open(Of MT.FL_SET)("M_FL_SET", Sub(d)
                     Tick(d, "K_TAX", True)
                     UI.Answer(reply, "OK")
-                    Click(d, "B_CANCEL")
+                    UI.Click(d, "B_CANCEL")
                     Assert.Equal(reply = "Cancel", d.DialogResult = DialogResult.None)
                     Assert.Equal(If(reply = "Yes", "TRUE", "FALSE"), Stored()(0))
                 End Sub)
@@ -194,15 +175,15 @@ Public Class SettingsTests
     Sub GeneralSettingListsTheCostTypes()
         Dim rows As String() = Nothing, shown As String = Nothing
         UI.Run(Sub()
-            Start()
+            UI.Start()
             Open(Of MT.FL_COST_SET)("M_FL_COST_SET", Sub(d)
-                Dim g = Ctl(Of DataGridView)(d, "DGV2")
+                Dim g = UI.Ctl(Of DataGridView)(d, "DGV2")
                 rows = g.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray()
                 ' The id column is hidden; name and account are 200 wide.
                 shown = String.Join("|", {0, 1, 3}.Select(Function(i) If(g.Columns(i).Visible, g.Columns(i).Width, 0)))
             End Sub)
         End Sub)
-        Assert.Equal(UI.Sql("SELECT CONCAT_WS('|', var_id, var_name, var_desc, var_acc_id) FROM ame_sys_add_cost ORDER BY var_id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))), rows)
+        Assert.Equal(UI.Col("SELECT CONCAT_WS('|', var_id, var_name, var_desc, var_acc_id) FROM ame_sys_add_cost ORDER BY var_id"), rows)
         Assert.Contains("801|T8 Freight|d1|COGS-801", rows)
         Assert.Equal("0|200|200", shown)
     End Sub
@@ -210,13 +191,12 @@ Public Class SettingsTests
     <Fact>
     Sub GeneralSettingSaveStoresRenamedTypesAndAccounts()
         UI.Run(Sub()
-            Start()
+            UI.Start()
             Open(Of MT.FL_COST_SET)("M_FL_COST_SET", Sub(d)
                 Rename(d, 801, "T8 Carriage")
                 ' Ctrl+S, as the grid passes the key on.
-                Dim g = Ctl(Of DataGridView)(d, "DGV2")
-                GetType(Control).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                    Invoke(g, {Message.Create(g.Handle, &H100, New IntPtr(Keys.S), IntPtr.Zero), Keys.Control Or Keys.S})
+                Dim g = UI.Ctl(Of DataGridView)(d, "DGV2")
+                UI.Raise(g, "ProcessCmdKey", Message.Create(g.Handle, &H100, New IntPtr(Keys.S), IntPtr.Zero), Keys.Control Or Keys.S)
             End Sub)
             Assert.Equal({"Saved successfully."}, UI.Messages)
         End Sub)
@@ -227,20 +207,20 @@ Public Class SettingsTests
     Sub GeneralSettingRefusesWithoutAddRightAndEmptyOrDuplicateNames()
         UI.Sql("DELETE FROM ame_sys_user_right WHERE var_uid = @p0 AND var_form = 'FL_COST_SET' AND var_permission = 'Add'", UID)
         UI.Run(Sub()
-            Start()
+            UI.Start()
             Open(Of MT.FL_COST_SET)("M_FL_COST_SET", Sub(d)
-                Dim g = Ctl(Of DataGridView)(d, "DGV2")
+                Dim g = UI.Ctl(Of DataGridView)(d, "DGV2")
                 Rename(d, 802, "T8 Carriage")
-                Click(d, "M_SAVE")
+                UI.Click(d, "M_SAVE")
                 Assert.Equal({"You do not have the Add permission on FL_COST_SET."}, UI.Messages)
                 UI.Sql("INSERT INTO ame_sys_user_right VALUES (@p0, 'FL_COST_SET', 'Add')", UID)
                 Rename(d, 801, "")
-                Click(d, "M_SAVE")
+                UI.Click(d, "M_SAVE")
                 Assert.Equal("Type of Additional COGS cannot be empty.", UI.Messages.Last())
                 Assert.Equal({801, 1}, {CInt(g.CurrentRow.Cells(0).Value), g.CurrentCell.ColumnIndex})
                 Rename(d, 801, "T8 Freight")
                 Rename(d, 802, "t8 FREIGHT")
-                Click(d, "M_SAVE")
+                UI.Click(d, "M_SAVE")
                 Assert.Equal("Duplicate Type of Additional COGS : 't8 freight'", UI.Messages.Last())
                 Assert.Equal({802, 1}, {CInt(g.CurrentRow.Cells(0).Value), g.CurrentCell.ColumnIndex})
             End Sub)
@@ -251,12 +231,12 @@ Public Class SettingsTests
     <Fact>
     Sub GeneralSettingAsksToSaveOnClose()
         UI.Run(Sub()
-            Start()
+            UI.Start()
             For Each reply In {"Cancel", "No", "Yes"}
                 Open(Of MT.FL_COST_SET)("M_FL_COST_SET", Sub(d)
                     Rename(d, 801, "T8 " & reply)
                     UI.Answer(reply, "OK")
-                    Click(d, "M_CLOSE")
+                    UI.Click(d, "M_CLOSE")
                     Assert.Equal(reply = "Cancel", d.Visible)
                 End Sub)
                 Assert.Equal(If(reply = "Yes", "T8 Yes|Additional Costing: T8 Yes", "T8 Freight|Additional Costing: T8 Freight"), Cost(801))

@@ -5,56 +5,33 @@ Imports CustomClass.CustomModule
 Public Class ShipAddressTests
     Implements IDisposable
 
-    Private Shared Failure As Exception
-
     ' Zones of their own: two active ones sharing "T9-Z", one inactive.
     Sub New()
         Dispose()
         UI.Sql("INSERT INTO ame_mt_del_zone VALUES ('T9-Z1', 'T9 North', 0), ('T9-Z2', 'T9 South', 0), ('T9-Z3', 'T9 Old', 1)")
-        Failure = Nothing
     End Sub
 
     Sub Dispose() Implements IDisposable.Dispose
-        UI.Sql("DELETE FROM ame_mt_del_zone WHERE var_id LIKE 'T9-%'")
-    End Sub
-
-    Private Shared Function Box(d As Form, name As String) As TextBox
-        Return CType(d.Controls(name), TextBox)
-    End Function
-
-    ' Raises a control's event as Windows Forms does (its protected On... method), so the handlers the screen wired run.
-    Private Shared Sub Raise(c As Control, onEvent As String, e As EventArgs)
-        c.GetType().GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+        UI.Delete("T9-%", "ame_mt_del_zone")
     End Sub
 
     Private Shared Sub Enter(box As TextBox)
-        Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        UI.Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
     End Sub
 
-    ' The user double-clicks a row: it becomes the current (selected) row, then the grid raises CellDoubleClick.
-    Private Shared Sub DoubleClick(grid As DataGridView, row As Integer)
-        grid.CurrentCell = grid.Rows(row).Cells(0)
-        Raise(grid, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, row))
-    End Sub
-
-    ' Runs the steps on the next address dialog from its own message loop, so the message boxes they
-    ' raise are answered; a failure is kept for the test, and a dialog the steps left open is cancelled.
+    ' Runs the steps on the next address dialog; a dialog the steps left open is cancelled.
     Private Shared Sub Drive(steps As Action(Of MT.MT_SHIP_ADDR))
-        UI.OnDialog(Of MT.MT_SHIP_ADDR)(Sub(d) d.BeginInvoke(New MethodInvoker(
-            Sub()
-                Try
-                    steps(d)
-                Catch ex As Exception
-                    Failure = ex
-                Finally
-                    If d.DialogResult = DialogResult.None Then d.B_CANCEL.PerformClick()
-                End Try
-            End Sub)))
+        UI.OnDialog(Of MT.MT_SHIP_ADDR)(Sub(d)
+            Try
+                steps(d)
+            Finally
+                If d.DialogResult = DialogResult.None Then d.B_CANCEL.PerformClick()
+            End Try
+        End Sub)
     End Sub
 
     Private Shared Sub Open()
-        F.MainMenuStrip.Items("M_SHIP_ADDR").PerformClick()
-        If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
+        UI.Click(F, "M_SHIP_ADDR")
     End Sub
 
     Private Shared ReadOnly Property Ship As DataTable
@@ -66,118 +43,115 @@ Public Class ShipAddressTests
     <Fact>
     Sub TypedAddressIsKeptAndItsNameThenRefused()
         UI.Run(Sub()
-                   F = New MAIN_MENU
-                   F.Show()
-                   Drive(Sub(d)
-                             Dim parts = {d.T_ADDR_1, d.T_ADDR_2, d.T_ADDR_3, d.T_ADDR_4, d.T_ADDR_5, d.T_ADDR_6, d.T_ADDR_7}
-                             Dim words = {"12", "Main St", "Green", "Riverside", "Lakeview", "North", "Land"}
-                             For i = 0 To 6
-                                 parts(i).Text = words(i)
-                                 Raise(parts(i), "OnKeyUp", New KeyEventArgs(Keys.D))
-                                 Assert.Equal(String.Join(" ", words.Take(i + 1).Concat(Enumerable.Repeat("", 6 - i))), d.T_ADDR.Text)
-                             Next
-                             d.T_ADDR_NAME.Text = "T9 Home"
-                             Box(d, "T_DEL_ZONE").Text = "t9-z1"
-                             Enter(d.T_ADDR_NAME)
-                             Assert.Equal(DialogResult.OK, d.DialogResult)
-                         End Sub)
-                   Open()
-                   Assert.Empty(UI.Messages)
-                   Assert.Equal({"T9 Home", "12 Main St Green Riverside Lakeview North Land", "t9-z1"}, Ship.Rows(0).ItemArray.Skip(1))
+            UI.Start()
+            Drive(Sub(d)
+                Dim parts = {d.T_ADDR_1, d.T_ADDR_2, d.T_ADDR_3, d.T_ADDR_4, d.T_ADDR_5, d.T_ADDR_6, d.T_ADDR_7}
+                Dim words = {"12", "Main St", "Green", "Riverside", "Lakeview", "North", "Land"}
+                For i = 0 To 6
+                    parts(i).Text = words(i)
+                    UI.Raise(parts(i), "OnKeyUp", New KeyEventArgs(Keys.D))
+                    Assert.Equal(String.Join(" ", words.Take(i + 1).Concat(Enumerable.Repeat("", 6 - i))), d.T_ADDR.Text)
+                Next
+                d.T_ADDR_NAME.Text = "T9 Home"
+                UI.Ctl(Of TextBox)(d, "T_DEL_ZONE").Text = "t9-z1"
+                Enter(d.T_ADDR_NAME)
+                Assert.Equal(DialogResult.OK, d.DialogResult)
+            End Sub)
+            Open()
+            Assert.Empty(UI.Messages)
+            Assert.Equal({"T9 Home", "12 Main St Green Riverside Lakeview North Land", "t9-z1"}, Ship.Rows(0).ItemArray.Skip(1))
 
-                   ' The next address may not take the same name, in any case.
-                   Drive(Sub(d)
-                             d.T_ADDR_NAME.Text = " t9 HOME "
-                             d.B_OK.PerformClick()
-                         End Sub)
-                   Open()
-                   Assert.Equal({"The shipping address t9 HOME is already used."}, UI.Messages)
-                   Assert.Equal(1, Ship.Rows.Count)
-               End Sub)
+            ' The next address may not take the same name, in any case.
+            Drive(Sub(d)
+                d.T_ADDR_NAME.Text = " t9 HOME "
+                d.B_OK.PerformClick()
+            End Sub)
+            Open()
+            Assert.Equal({"The shipping address t9 HOME is already used."}, UI.Messages)
+            Assert.Equal(1, Ship.Rows.Count)
+        End Sub)
     End Sub
 
     <Fact>
     Sub OkRefusesBlankOrUsedNamesAndUnknownOrInactiveZones()
         UI.Run(Sub()
-                   F = New MAIN_MENU
-                   F.Show()
-                   Ship.Rows.Add(1, "T9 Office", "1 First St", "")
-                   Drive(Sub(d)
-                             Enter(d.T_ADDR_3)
-                             d.T_ADDR_NAME.Text = "T9 OFFICE"
-                             d.B_OK.PerformClick()
-                             d.T_ADDR_NAME.Text = "T9 Depot"
-                             For Each zone In {"T9-Q", "T9-Z3"}
-                                 Box(d, "T_DEL_ZONE").Text = zone
-                                 d.B_OK.PerformClick()
-                             Next
-                             Assert.Equal(DialogResult.None, d.DialogResult)
-                         End Sub)
-                   Open()
-                   Assert.Equal({"The Shipping Address Name is blank. Operation not allowed!",
-                                 "The shipping address T9 OFFICE is already used.",
-                                 "The Delivery Zone T9-Q does not exist.",
-                                 "The Delivery Zone T9-Z3 does not exist."}, UI.Messages)
-                   Assert.Equal(1, Ship.Rows.Count)
+            UI.Start()
+            Ship.Rows.Add(1, "T9 Office", "1 First St", "")
+            Drive(Sub(d)
+                Enter(d.T_ADDR_3)
+                d.T_ADDR_NAME.Text = "T9 OFFICE"
+                d.B_OK.PerformClick()
+                d.T_ADDR_NAME.Text = "T9 Depot"
+                For Each zone In {"T9-Q", "T9-Z3"}
+                    UI.Ctl(Of TextBox)(d, "T_DEL_ZONE").Text = zone
+                    d.B_OK.PerformClick()
+                Next
+                Assert.Equal(DialogResult.None, d.DialogResult)
+            End Sub)
+            Open()
+            Assert.Equal({"The Shipping Address Name is blank. Operation not allowed!",
+                          "The shipping address T9 OFFICE is already used.",
+                          "The Delivery Zone T9-Q does not exist.",
+                          "The Delivery Zone T9-Z3 does not exist."}, UI.Messages)
+            Assert.Equal(1, Ship.Rows.Count)
 
-                   ' Editing an address: its own name is not counted, another's is.
-                   Ship.Rows.Add(2, "T9 Home", "", "")
-                   For Each name In {"t9 home", "T9 Office"}
-                       Dim result As DialogResult
-                       Using frm As New MT.MT_SHIP_ADDR With {.AddedMode = False, .DT_SHIP = Ship}
-                           frm.T_ADDR_NAME.Text = "T9 Home"
-                           Drive(Sub(d)
-                                     d.T_ADDR_NAME.Text = name
-                                     d.B_OK.PerformClick()
-                                 End Sub)
-                           result = frm.ShowDialog()
-                       End Using
-                       Assert.Equal(If(name = "t9 home", DialogResult.OK, DialogResult.Cancel), result)
-                   Next
-                   Assert.Equal("The shipping address T9 Office is already used.", UI.Messages.Last())
-                   Assert.Null(Failure)
-               End Sub)
+            ' Editing an address: its own name is not counted, another's is.
+            Ship.Rows.Add(2, "T9 Home", "", "")
+            For Each name In {"t9 home", "T9 Office"}
+                Dim result As DialogResult
+                Using frm As New MT.MT_SHIP_ADDR With {.AddedMode = False, .DT_SHIP = Ship}
+                    frm.T_ADDR_NAME.Text = "T9 Home"
+                    Drive(Sub(d)
+                        d.T_ADDR_NAME.Text = name
+                        d.B_OK.PerformClick()
+                    End Sub)
+                    result = frm.ShowDialog()
+                End Using
+                Assert.Equal(If(name = "t9 home", DialogResult.OK, DialogResult.Cancel), result)
+            Next
+            Assert.Equal("The shipping address T9 Office is already used.", UI.Messages.Last())
+            Assert.Null(UI.Failure)
+        End Sub)
     End Sub
 
     <Fact>
     Sub ZoneLookUpFillsTheBox()
         UI.Run(Sub()
-                   F = New MAIN_MENU
-                   F.Show()
-                   Dim listed As String() = Nothing, found As New List(Of String)
-                   Drive(Sub(d)
-                             Dim zone = Box(d, "T_DEL_ZONE")
-                             ' The look-up dialog lists the active zones matching the box; a double-click takes one.
-                             zone.Text = "T9-Z"
-                             UI.OnDialog(Of DIALOG)(Sub(g)
-                                                        listed = g.dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
-                                                        Dim row = Array.IndexOf(listed, "T9-Z2")
-                                                        DoubleClick(g.dgv, row)
-                                                    End Sub)
-                             CType(d.Controls("B_DEL_ZONE"), Button).PerformClick()
-                             found.Add(zone.Text)
+            UI.Start()
+            Dim listed As String() = Nothing, found As New List(Of String)
+            Drive(Sub(d)
+                Dim zone = UI.Ctl(Of TextBox)(d, "T_DEL_ZONE")
+                ' The look-up dialog lists the active zones matching the box; a double-click takes one.
+                zone.Text = "T9-Z"
+                UI.OnDialog(Of DIALOG)(Sub(g)
+                    listed = UI.Col(g.dgv)
+                    Dim row = Array.IndexOf(listed, "T9-Z2")
+                    UI.DoubleClick(g.dgv, row)
+                End Sub)
+                UI.Click(d, "B_DEL_ZONE")
+                found.Add(zone.Text)
 
-                             ' Enter in the box: no match warns, one match is taken at once, several wait for a pick.
-                             zone.Text = "T9-NONE"
-                             Enter(zone)
-                             found.Add(zone.Text)
-                             zone.Text = "T9-Z1"
-                             Enter(zone)
-                             found.Add(zone.Text)
-                             Assert.Null(d.Controls("SHOW"))
-                             zone.Text = "T9-Z"
-                             Enter(zone)
-                             Dim pop = CType(d.Controls("SHOW"), SHOW)
-                             Assert.Equal({"T9-Z1", "T9-Z2"}, pop.DGV.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
-                             DoubleClick(pop.DGV, 1)
-                             found.Add(zone.Text)
-                             Assert.Null(d.Controls("SHOW"))
-                         End Sub)
-                   Open()
-                   Assert.Equal({"T9-Z1", "T9-Z2"}, listed)
-                   Assert.Equal({"T9-Z2", "T9-NONE", "T9-Z1", "T9-Z2"}, found)
-                   Assert.Equal({"No record found."}, UI.Messages)
-               End Sub)
+                ' Enter in the box: no match warns, one match is taken at once, several wait for a pick.
+                zone.Text = "T9-NONE"
+                Enter(zone)
+                found.Add(zone.Text)
+                zone.Text = "T9-Z1"
+                Enter(zone)
+                found.Add(zone.Text)
+                Assert.Null(d.Controls("SHOW"))
+                zone.Text = "T9-Z"
+                Enter(zone)
+                Dim pop = CType(d.Controls("SHOW"), SHOW)
+                Assert.Equal({"T9-Z1", "T9-Z2"}, UI.Col(pop.DGV))
+                UI.DoubleClick(pop.DGV, 1)
+                found.Add(zone.Text)
+                Assert.Null(d.Controls("SHOW"))
+            End Sub)
+            Open()
+            Assert.Equal({"T9-Z1", "T9-Z2"}, listed)
+            Assert.Equal({"T9-Z2", "T9-NONE", "T9-Z1", "T9-Z2"}, found)
+            Assert.Equal({"No record found."}, UI.Messages)
+        End Sub)
     End Sub
 
 End Class

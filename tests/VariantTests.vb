@@ -24,33 +24,19 @@ Public Class VariantTests
     End Sub
 
     Private Shared Sub Clean()
-        For Each t In {"sm_ite", "sm_ite_det", "sm_ite_opt", "ame_mt_ite"}
-            UI.Sql("DELETE FROM " & t & " WHERE var_id LIKE 'T5-%'")
-        Next
+        UI.Delete("T5-%", "sm_ite", "sm_ite_det", "sm_ite_opt", "ame_mt_ite")
     End Sub
 
     ' Main window -> Item Master -> item T5-A.
     Private Shared Function Open() As MT.MT_ITE_MAIN
-        F = New MAIN_MENU
-        F.Show()
-        F.MainMenuStrip.Items("M_ITE_MAIN").PerformClick()
-        Dim ite = F.MdiChildren.OfType(Of MT.MT_ITE_MAIN)().Single()
-        Browse(ite)
+        Dim ite = UI.ItemMaster()
+        UI.Browse(ite, "T5-A")
         Return ite
-    End Function
-
-    Private Shared Sub Browse(ite As MT.MT_ITE_MAIN)
-        ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", "T5-A")
-        ite.B_N.PerformClick()
-    End Sub
-
-    Private Shared Function C(Of T As Control)(frm As Control, name As String) As T
-        Return CType(frm.Controls.Find(name, True).First(), T)
     End Function
 
     ' Values picked in the option's box as a user does: enter, pick, commit.
     Private Shared Sub Choose(ite As MT.MT_ITE_MAIN, opt As Integer, ParamArray values() As Integer)
-        Dim cb = C(Of ComboBox)(ite, "C_OPT_" & opt)
+        Dim cb = UI.Ctl(Of ComboBox)(ite, "C_OPT_" & opt)
         For Each v In values
             ite.Event_ComboBoxEnter(cb, EventArgs.Empty)
             cb.SelectedValue = v
@@ -59,60 +45,42 @@ Public Class VariantTests
     End Sub
 
     Private Shared Sub CloseTag(ite As MT.MT_ITE_MAIN, value As Integer)
-        C(Of Label)(ite, "L_OPTION_" & value).Controls.OfType(Of Button)().First().PerformClick()
-    End Sub
-
-    Private Shared Sub Click(ite As MT.MT_ITE_MAIN, name As String)
-        C(Of Button)(ite, name).PerformClick()
+        UI.Ctl(Of Label)(ite, "L_OPTION_" & value).Controls.OfType(Of Button)().First().PerformClick()
     End Sub
 
     Private Shared Function Rows(g As DataGridView) As String()
         Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", {r.Cells(1).Value, r.Cells(2).Value, r.Cells("Item ID").Value})).ToArray()
     End Function
 
-    Private Shared Function Q(sql As String) As String()
-        Return UI.Sql(sql).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
-    End Function
-
     Private Shared Function Attributes() As String()
-        Return Q("SELECT CONCAT(tin_opt_id, ';', var_value) FROM sm_ite_opt WHERE var_id = 'T5-A' ORDER BY 1")
+        Return UI.Col("SELECT CONCAT(tin_opt_id, ';', var_value) FROM sm_ite_opt WHERE var_id = 'T5-A' ORDER BY 1")
     End Function
-
-    ' Acts on the next visible T with no message box in front, after the tick: Mono's timer does not tick
-    ' inside its own handler, so a message box opened there would never be answered.
-    Private Shared Sub Dlg(Of T As Form)(act As Action(Of T))
-        UI.Dialogs.Enqueue(Function(f)
-                               If TypeOf f IsNot T OrElse Not f.Visible OrElse Application.OpenForms.Cast(Of Form).Any(Function(m) m.Visible AndAlso m.GetType().Name.Contains("MessageBox")) Then Return False
-                               f.BeginInvoke(Sub() act(CType(f, T)))
-                               Return True
-                           End Function)
-    End Sub
 
     ' Picks this id in the next look-up; Listed keeps the ids offered.
     Private Shared Sub Pick(id As String)
-        Dlg(Of DIALOG)(Sub(d)
-                           Listed = d.dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
-                           d.dgv.ClearSelection()
-                           d.dgv.Rows(Array.IndexOf(Listed, id)).Selected = True
-                           d.DialogResult = DialogResult.OK
-                       End Sub)
+        UI.OnDialog(Of DIALOG)(Sub(d)
+            Listed = UI.Col(d.dgv)
+            d.dgv.ClearSelection()
+            d.dgv.Rows(Array.IndexOf(Listed, id)).Selected = True
+            d.DialogResult = DialogResult.OK
+        End Sub)
     End Sub
 
     ' Types into the dialog's boxes (name, text pairs) and presses the button.
     Private Shared Sub Type(d As Form, button As String, ParamArray boxes() As String)
         For i = 0 To boxes.Length - 1 Step 2
-            C(Of TextBox)(d, boxes(i)).Text = boxes(i + 1)
+            UI.Ctl(Of TextBox)(d, boxes(i)).Text = boxes(i + 1)
         Next
-        C(Of Button)(d, button).PerformClick()
+        UI.Click(d, button)
     End Sub
 
     ' The option's "Add" link; its dialog gets the value and OK.
     Private Shared Sub AddAttribute(ite As MT.MT_ITE_MAIN, opt As Integer, value As Integer)
-        Dlg(Of MT.MT_ITE_MAIN_OPTION)(Sub(d)
-                                          C(Of ComboBox)(d, "C_OPTION").SelectedValue = value
-                                          C(Of Button)(d, "B_OK").PerformClick()
-                                      End Sub)
-        ite.Event_ButtonAddClick(C(Of LinkLabel)(ite, "LL_" & opt), EventArgs.Empty)
+        UI.OnDialog(Of MT.MT_ITE_MAIN_OPTION)(Sub(d)
+            UI.Ctl(Of ComboBox)(d, "C_OPTION").SelectedValue = value
+            UI.Click(d, "B_OK")
+        End Sub)
+        ite.Event_ButtonAddClick(UI.Ctl(Of LinkLabel)(ite, "LL_" & opt), EventArgs.Empty)
     End Sub
 
     <Fact>
@@ -120,7 +88,7 @@ Public Class VariantTests
         UI.Run(Sub()
             Dim ite = Open()
             Choose(ite, 1, 101, 102) : Choose(ite, 2, 103, 104, 104)
-            Assert.Equal(2, C(Of Control)(ite, "FPL_2").Controls.Count)
+            Assert.Equal(2, UI.Ctl(Of Control)(ite, "FPL_2").Controls.Count)
             Assert.Equal({"101103|Red, Small|", "101104|Red, Large|", "102103|Blue, Small|", "102104|Blue, Large|"}, Rows(ite.DGV1))
             CloseTag(ite, 101)
             Assert.Equal({"102103|Blue, Small|", "102104|Blue, Large|"}, Rows(ite.DGV1))
@@ -132,9 +100,9 @@ Public Class VariantTests
         UI.Run(Sub()
             Dim ite = Open()
             ' OK with no value keeps the dialog open; Cancel then stores nothing.
-            Dlg(Of MT.MT_ITE_MAIN_OPTION)(Sub(d) C(Of Button)(d, "B_OK").PerformClick())
-            Dlg(Of MT.MT_ITE_MAIN_OPTION)(Sub(d) C(Of Button)(d, "B_CANCEL").PerformClick())
-            ite.Event_ButtonAddClick(C(Of LinkLabel)(ite, "LL_1"), EventArgs.Empty)
+            UI.OnDialog(Of MT.MT_ITE_MAIN_OPTION)(Sub(d) UI.Click(d, "B_OK"))
+            UI.OnDialog(Of MT.MT_ITE_MAIN_OPTION)(Sub(d) UI.Click(d, "B_CANCEL"))
+            ite.Event_ButtonAddClick(UI.Ctl(Of LinkLabel)(ite, "LL_1"), EventArgs.Empty)
             Assert.Equal({"Invalid Item Attribute is required."}, UI.Messages)
             Assert.Empty(Attributes())
             For Each v In {101, 102, 103, 104}
@@ -181,21 +149,21 @@ Public Class VariantTests
         UI.Sql("INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red'), ('T5-A', 1, 'Blue')")
         UI.Run(Sub()
             Dim ite = Open()
-            Dim tab = C(Of TabControl)(ite, "TC1")
+            Dim tab = UI.Ctl(Of TabControl)(ite, "TC1")
             AddAttribute(ite, 2, 103)
-            Click(ite, "B_LINK")
-            Assert.Equal(0, ite.DGV4.RowCount + Q("SELECT var_code FROM sm_ite_det WHERE var_id = 'T5-A'").Length)
+            UI.Click(ite, "B_LINK")
+            Assert.Equal(0, ite.DGV4.RowCount + UI.Col("SELECT var_code FROM sm_ite_det WHERE var_id = 'T5-A'").Length)
             ite.DGV1.Rows(1).Cells("Item ID").Value = "T5-I2"
-            Click(ite, "B_LINK")
+            UI.Click(ite, "B_LINK")
             Assert.Equal({"101103|Red, Small|"}, Rows(ite.DGV1))
             Assert.Equal({"102103|Blue, Small|T5-I2"}, Rows(ite.DGV4))
             Assert.Equal(1, tab.SelectedIndex)
-            Assert.Equal({"102103|Blue, Small|T5-I2|1"}, Q("SELECT CONCAT_WS('|', var_code, var_option, var_item_id, tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
+            Assert.Equal({"102103|Blue, Small|T5-I2|1"}, UI.Col("SELECT CONCAT_WS('|', var_code, var_option, var_item_id, tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
             ite.DGV4.Rows(0).Cells(0).Value = True
-            Click(ite, "B_UNLINK")
+            UI.Click(ite, "B_UNLINK")
             Assert.Equal(0, ite.DGV4.RowCount + tab.SelectedIndex)
             Assert.Equal({"102103|Blue, Small|T5-I2"}, Rows(ite.DGV1))
-            Assert.Equal({"0"}, Q("SELECT CONCAT(tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
+            Assert.Equal({"0"}, UI.Col("SELECT CONCAT(tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
         End Sub)
     End Sub
 
@@ -206,10 +174,10 @@ Public Class VariantTests
             Dim ite = Open()
             ite.DGV4_CellClick(ite.DGV4, New DataGridViewCellEventArgs(0, 0))
             Dim child = F.MdiChildren.OfType(Of MT.MT_ITE)().Single()
-            Assert.Equal("T5-I1", C(Of TextBox)(child, "T_ID").Text)
+            Assert.Equal("T5-I1", UI.Ctl(Of TextBox)(child, "T_ID").Text)
             ite.DGV4_CellClick(ite.DGV4, New DataGridViewCellEventArgs(0, 1))
             Assert.Same(child, F.MdiChildren.OfType(Of MT.MT_ITE)().Single())
-            Assert.Equal("T5 two", C(Of TextBox)(child, "T_NAME").Text)
+            Assert.Equal("T5 two", UI.Ctl(Of TextBox)(child, "T_NAME").Text)
         End Sub)
     End Sub
 
@@ -226,7 +194,7 @@ Public Class VariantTests
             Pick("T5-B")
             copy("M_COPY_2")
             Assert.Equal({"***NEW***", "T5 other", ""}, state())
-            Browse(ite)
+            UI.Browse(ite, "T5-A")
             Pick("T5-B")
             copy("M_COPY_2")
             Assert.Equal({"T5-A", "T5 other", "Save"}, state())
@@ -251,20 +219,15 @@ Public Class VariantTests
             Assert.Equal({"True", "False"}, cells({"Inventory", "Delivery"}))
             menu("CTMS_TURN_OFF") : menu("CTMS_SET")
             Assert.Equal({"False", "True"}, cells({"Inventory", "Delivery"}))
-            Dlg(Of MT.MT_ITE_MAIN_PRICE)(Sub(d) Type(d, "B_OK", "T_PRICE", "12.5"))
+            UI.OnDialog(Of MT.MT_ITE_MAIN_PRICE)(Sub(d) Type(d, "B_OK", "T_PRICE", "12.5"))
             menu("CTMS_PRICE")
-            Dlg(Of MT.MT_ITE_MAIN_PRICE)(Sub(d) Type(d, "B_CANCEL", "T_PRICE", "99"))
+            UI.OnDialog(Of MT.MT_ITE_MAIN_PRICE)(Sub(d) Type(d, "B_CANCEL", "T_PRICE", "99"))
             menu("CTMS_PRICE")
-            Dlg(Of MT.MT_ITE_MAIN_RANGE)(Sub(d) Type(d, "B_OK", "T_MIN", "1", "T_MAX", "5"))
+            UI.OnDialog(Of MT.MT_ITE_MAIN_RANGE)(Sub(d) Type(d, "B_OK", "T_MIN", "1", "T_MAX", "5"))
             menu("CTMS_RANGE")
             Assert.Equal({"12.5", "1", "5"}, cells({"Price", "Min Delivery", "Max Delivery"}))
             ' Attach: the file typed into Mono's file dialog becomes the row's picture.
-            UI.Dialogs.Enqueue(Function(f)
-                                   If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Return False
-                                   f.Controls.OfType(Of ComboBox)().First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = png
-                                   CType(f.AcceptButton, Button).PerformClick()
-                                   Return True
-                               End Function)
+            UI.OnFileDialog(png, "Open")
             menu("CTMS_ATTACH")
             Assert.Equal("101103.png", cells({"Image Path"})(0))
             Assert.IsAssignableFrom(Of Image)(r0.Cells("Image").Value)
