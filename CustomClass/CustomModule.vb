@@ -433,15 +433,10 @@ Public Module CustomModule
         Dim root As String = ""
         Dim dt As DataTable = GetTable("ame_sys_config", "COALESCE(var_name, '')", , {"var_id", "=", "ATTACH_PATH"})
         If dt.Rows.Count > 0 Then root = NullOK(dt.Rows(0)(0))
-        Dim path As String = LocalPath(root & "\" & key)
+        Dim path As String = root & "\" & key
         menuItem.Checked = root <> "" AndAlso Directory.Exists(path) AndAlso Directory.GetFiles(path).Length > 0
     End Sub
 
-    ' "\" paths from the callers also work where the separator is "/".
-    Private Function LocalPath(ByVal p As String) As String
-        If IO.Path.DirectorySeparatorChar = "/"c Then Return p.Replace("\", "/")
-        Return p
-    End Function
 #End Region
 
 #Region "Navigation"
@@ -524,7 +519,7 @@ Public Module CustomModule
 
     Public Function DirectoryExists(ByVal path As String) As Boolean
         If String.IsNullOrEmpty(path) Then Return False
-        Return Directory.Exists(LocalPath(path))
+        Return Directory.Exists(path)
     End Function
 
     Public Function ToBoolean(ByVal obj As Object) As Boolean
