@@ -85,8 +85,12 @@ Public Class VariantTests
 
     <Fact>
     Sub ChosenValuesBecomeTagsAndTheVariants()
+        UI.Sql("INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red')")
         UI.Run(Sub()
+            ' New after an item with a stored tag: no tags, and every option box takes values again.
             Dim ite = Open()
+            ite.M_NEW.PerformClick()
+            Assert.Equal(0, UI.Ctl(Of Control)(ite, "FPL_1").Controls.Count)
             Choose(ite, 1, 101, 102) : Choose(ite, 2, 103, 104, 104)
             Assert.Equal(2, UI.Ctl(Of Control)(ite, "FPL_2").Controls.Count)
             Assert.Equal({"101103|Red, Small|", "101104|Red, Large|", "102103|Blue, Small|", "102104|Blue, Large|"}, Rows(ite.DGV1))
@@ -123,9 +127,32 @@ Public Class VariantTests
     End Sub
 
     <Fact>
-    Sub ItemLookUpLeavesOutUsedItemsAndFillsTheRow()
+    Sub BrowsingShowsEachItemsOwnTagsTypeAndVariants()
+        UI.Sql("UPDATE sm_ite SET int_typ_det = 12 WHERE var_id = 'T5-B';" &
+               "INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red'), ('T5-A', 2, 'Small')")
         UI.Run(Sub()
             Dim ite = Open()
+            ' Tags, ticked type boxes, variants, linked items.
+            Dim state = Function() {String.Join(",", {"FPL_1", "FPL_2"}.SelectMany(Function(n) UI.Ctl(Of Control)(ite, n).Controls.Cast(Of Control)().Select(Function(l) l.Text))),
+                                    String.Join(",", UI.Ctl(Of GroupBox)(ite, "GB1").Controls.OfType(Of CheckBox)().Where(Function(k) k.Checked).Select(Function(k) k.Name)),
+                                    String.Join(",", Rows(ite.DGV1)), String.Join(",", Rows(ite.DGV4))}
+            Dim a = {"Red,Small", "K_TYP_11", "101103|Red, Small|", ""}
+            Assert.Equal(a, state())
+            UI.Browse(ite, "T5-B")
+            Assert.Equal({"", "K_TYP_12", "", "X||T5-I3"}, state())
+            UI.Browse(ite, "T5-A")
+            Assert.Equal(a, state())
+            UI.Answer("Yes")
+            CloseTag(ite, 103)
+            Assert.Equal({"T5-A;1;Red"}, UI.Col("SELECT CONCAT_WS(';', var_id, tin_opt_id, var_value) FROM sm_ite_opt WHERE var_id LIKE 'T5-%'"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Sub ItemLookUpLeavesOutUsedItemsAndFillsTheRow()
+        UI.Run(Sub()
+            Dim ite = UI.ItemMaster()
+            ite.M_NEW.PerformClick()
             Dim g = ite.DGV1
             Choose(ite, 1, 101, 102) : Choose(ite, 2, 103)
             ' F5 (the cell's button) in row 1, "T5-I" typed: T5-I3 is used by item B.
@@ -146,24 +173,28 @@ Public Class VariantTests
 
     <Fact>
     Sub LinkMovesRowsWithAnItemAndUnlinkMovesTickedOnesBack()
-        UI.Sql("INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red'), ('T5-A', 1, 'Blue')")
+        Directory.CreateDirectory(Root)
+        UI.Sql("UPDATE ame_sys_config SET var_name = @p0 WHERE var_id = 'IMG_PATH'; UPDATE sm_ite SET var_prefix = 'MT-ITE-MAIN' WHERE var_id = 'T5-A';" &
+               "INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red'), ('T5-A', 1, 'Blue')", Root)
         UI.Run(Sub()
             Dim ite = Open()
             Dim tab = UI.Ctl(Of TabControl)(ite, "TC1")
             AddAttribute(ite, 2, 103)
             UI.Click(ite, "B_LINK")
             Assert.Equal(0, ite.DGV4.RowCount + UI.Col("SELECT var_code FROM sm_ite_det WHERE var_id = 'T5-A'").Length)
+            ' Saved variants keep their Option text, so Unlink shows them again with it.
+            ite.M_SAVE.PerformClick()
             ite.DGV1.Rows(1).Cells("Item ID").Value = "T5-I2"
             UI.Click(ite, "B_LINK")
             Assert.Equal({"101103|Red, Small|"}, Rows(ite.DGV1))
             Assert.Equal({"102103|Blue, Small|T5-I2"}, Rows(ite.DGV4))
             Assert.Equal(1, tab.SelectedIndex)
-            Assert.Equal({"102103|Blue, Small|T5-I2|1"}, UI.Col("SELECT CONCAT_WS('|', var_code, var_option, var_item_id, tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
+            Assert.Equal({"101103|Red, Small", "102103|Blue, Small|T5-I2|1"}, UI.Col("SELECT CONCAT_WS('|', var_code, var_option, var_item_id, tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A' ORDER BY 1"))
             ite.DGV4.Rows(0).Cells(0).Value = True
             UI.Click(ite, "B_UNLINK")
             Assert.Equal(0, ite.DGV4.RowCount + tab.SelectedIndex)
-            Assert.Equal({"102103|Blue, Small|T5-I2"}, Rows(ite.DGV1))
-            Assert.Equal({"0"}, UI.Col("SELECT CONCAT(tin_linked) FROM sm_ite_det WHERE var_id = 'T5-A'"))
+            Assert.Equal({"101103|Red, Small|", "102103|Blue, Small|T5-I2"}, Rows(ite.DGV1))
+            Assert.Equal({"0", "0"}, UI.Col("SELECT CONCAT(COALESCE(tin_linked, 0)) FROM sm_ite_det WHERE var_id = 'T5-A'"))
         End Sub)
     End Sub
 
@@ -206,10 +237,11 @@ Public Class VariantTests
         Directory.CreateDirectory(Root)
         Dim png = Path.Combine(Root, "in.png")
         Using b As New Bitmap(8, 8) : b.Save(png) : End Using
-        UI.Sql("UPDATE ame_sys_config SET var_name = @p0 WHERE var_id = 'IMG_PATH'", Root)
+        UI.Sql("UPDATE ame_sys_config SET var_name = @p0 WHERE var_id = 'IMG_PATH';" &
+               "INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red'), ('T5-A', 2, 'Small')", Root)
         UI.Run(Sub()
             Dim ite = Open()
-            Choose(ite, 1, 101, 102) : Choose(ite, 2, 103)
+            Choose(ite, 1, 102)
             Dim r0 = ite.DGV1.Rows(0)
             Dim cells = Function(n As String()) n.Select(Function(x) NullOK(r0.Cells(x).Value)).ToArray()
             r0.Cells("").Value = True
@@ -234,12 +266,14 @@ Public Class VariantTests
             Assert.True(File.Exists(Path.Combine(Root, "MT_ITE", "101103.png")))
             Assert.True({"Price", "Inventory", "Image Path"}.All(Function(n) ite.DGV1.Rows(1).Cells(n).Value Is Nothing))
             ' Attribute stores the row's values; the variants then follow the stored ones.
+            r0.Cells("").Value = False
+            ite.DGV1.Rows(1).Cells("").Value = True
             menu("CTMS_ATTRIBUTE")
-            Assert.Equal({"1;Red", "2;Small"}, Attributes())
-            Assert.Equal({"101103|Red, Small|"}, Rows(ite.DGV1))
+            Assert.Equal({"1;Blue", "1;Red", "2;Small"}, Attributes())
+            Assert.Equal({"101103|Red, Small|", "102103|Blue, Small|"}, Rows(ite.DGV1))
             ite.DGV1.Rows(0).Cells("").Value = True
             menu("CTMS_REMOVE")
-            Assert.Equal(0, ite.DGV1.RowCount)
+            Assert.Equal({"102103|Blue, Small|"}, Rows(ite.DGV1))
         End Sub)
     End Sub
 End Class

@@ -196,6 +196,10 @@ Partial Public Class MT_ITE_MAIN
             .SC1.Panel1.Controls.Cast(Of Control).ToList().ForEach(Sub(apt)
                                                                        apt.ResetText()
                                                                    End Sub)
+            ' A new item has no tags, and every option box that browsing or saving hid is shown
+            ' again.
+            .SC1.Panel1.Controls.OfType(Of FlowLayoutPanel).ToList().ForEach(Sub(apt) apt.Controls.Clear())
+            .SC1.Panel1.Controls.OfType(Of ComboBox).ToList().ForEach(Sub(apt) apt.Visible = True)
             '+++++++++++++++++++++++++++++++++++++++++++++++
             .GB1.Controls.Cast(Of Control) _
                     .Where(Function(apt) TypeOf apt Is RadioButton OrElse TypeOf apt Is CheckBox) _
@@ -429,10 +433,11 @@ Partial Public Class MT_ITE_MAIN
             .DGV1.Rows.Cast(Of DataGridViewRow).ToList() _
                     .ForEach(Sub(aps)
                                  With Me
-                                     ' Each table 0 row is the item number paired with one variant
-                                     ' ID from column 1.
+                                     ' Each table 0 row is the item number with one variant's ID
+                                     ' (column 1) and its Option text (column 2).
                                      Var_DataSet.Tables(0).Rows.Add(p_num,
-                                                                    aps.Cells(1).Value.ToString()
+                                                                    aps.Cells(1).Value.ToString(),
+                                                                    aps.Cells(2).Value
                                                                    )
                                  End With
                              End Sub)

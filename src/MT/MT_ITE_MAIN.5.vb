@@ -543,6 +543,11 @@ Partial Public Class MT_ITE_MAIN
                                                                                                                    c.Text = ""
                                                                                                                End Sub)
 
+        ' The type boxes are cleared too; the item's own type, stored attributes (tags) and the
+        ' variants built from them are loaded before its linked items.
+        GB1.Controls.OfType(Of CheckBox).ToList.ForEach(Sub(c) c.Checked = False)
+        Sub_AddOrRemoveAttribute()
+
         ' The result is read as at least six tables, indexes 0 to 5.
         dat_data = CustomClass.CustomModule.GetProcedure( _
                 "AME_PRO_LOAD_MT_ITE_MAIN", _
