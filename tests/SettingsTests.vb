@@ -148,6 +148,11 @@ Public Class SettingsTests
                     Assert.Equal("The Currency " & c & " does not exist.", UI.Messages.Last())
                     Assert.True(d.Visible And d.DialogResult = DialogResult.None)
                 Next
+                ' Yes on closing, with the currency refused, keeps the form open.
+                UI.Answer("Yes", "OK")
+                UI.Click(d, "B_CANCEL")
+                Assert.Equal("The Currency T8I does not exist.", UI.Messages.Last())
+                Assert.True(d.Visible And d.DialogResult = DialogResult.None)
             End Sub)
         End Sub)
         Assert.DoesNotContain("TRUE", Stored())
@@ -241,6 +246,14 @@ Public Class SettingsTests
                 End Sub)
                 Assert.Equal(If(reply = "Yes", "T8 Yes|Additional Costing: T8 Yes", "T8 Freight|Additional Costing: T8 Freight"), Cost(801))
             Next
+            ' Yes with a refused save (an empty name) keeps the form open with the edit.
+            Open(Of MT.FL_COST_SET)("M_FL_COST_SET", Sub(d)
+                Rename(d, 802, "")
+                UI.Answer("Yes", "OK")
+                UI.Click(d, "M_CLOSE")
+                Assert.True(d.Visible)
+                Assert.Equal("Type of Additional COGS cannot be empty.", UI.Messages.Last())
+            End Sub)
             Assert.Equal("Do you want to save your changes?", UI.Messages(0))
         End Sub)
     End Sub

@@ -25,6 +25,7 @@ Public Class VariantTests
 
     Private Shared Sub Clean()
         UI.Delete("T5-%", "sm_ite", "sm_ite_det", "sm_ite_opt", "ame_mt_ite")
+        UI.Sql("DELETE FROM sm_opt_det WHERE int_id = 151")
     End Sub
 
     ' Main window -> Item Master -> item T5-A.
@@ -85,7 +86,8 @@ Public Class VariantTests
 
     <Fact>
     Sub ChosenValuesBecomeTagsAndTheVariants()
-        UI.Sql("INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red')")
+        UI.Sql("INSERT INTO sm_ite_opt (var_id, tin_opt_id, var_value) VALUES ('T5-A', 1, 'Red');" &
+               "INSERT INTO sm_opt_det (int_id, tin_opt_id, var_name) VALUES (151, 1, 'T5 Midnight Blue Heather Melange')")
         UI.Run(Sub()
             ' New after an item with a stored tag: no tags, and every option box takes values again.
             Dim ite = Open()
@@ -96,6 +98,10 @@ Public Class VariantTests
             Assert.Equal({"101103|Red, Small|", "101104|Red, Large|", "102103|Blue, Small|", "102104|Blue, Large|"}, Rows(ite.DGV1))
             CloseTag(ite, 101)
             Assert.Equal({"102103|Blue, Small|", "102104|Blue, Large|"}, Rows(ite.DGV1))
+            ' A long value's tag is as wide as its text on one line.
+            Choose(ite, 1, 151)
+            Dim l = UI.Ctl(Of Label)(ite, "L_OPTION_151")
+            Assert.InRange(l.Width, TextRenderer.MeasureText(l.Text, l.Font).Width + 23, Integer.MaxValue)
         End Sub)
     End Sub
 

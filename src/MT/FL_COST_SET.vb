@@ -128,7 +128,8 @@ Public Class FL_COST_SET
         If Edited Then
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, AppMsg)
                 Case MsgBoxResult.Yes
-                    M_SAVE.PerformClick()
+                    ' A refused save leaves Edited set, so the form stays open with the edits.
+                    M_SAVE.PerformClick() : e.Cancel = Edited
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select

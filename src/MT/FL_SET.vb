@@ -120,13 +120,13 @@ Public Class FL_SET
         End Try
     End Sub
     ''' <summary>
-    ''' Yes saves through the OK button, Cancel keeps the form open, and No closes without saving.
+    ''' Yes saves through the OK button (a refused save keeps the form open), Cancel keeps the form open, and No closes without saving.
     ''' </summary>
     Sub Form_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If Edited Then
             Select Case MsgBox("Do you want to save your changes?", vbYesNoCancel + vbQuestion, AppMsg)
                 Case MsgBoxResult.Yes
-                    B_OK.PerformClick()
+                    B_OK.PerformClick() : e.Cancel = Edited
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
@@ -141,7 +141,11 @@ Public Class FL_SET
                                                                        K_CLA.CheckedChanged,
                                                                        K_CUR.CheckedChanged,
                                                                        K_LOT.CheckedChanged,
-                                                                       K_VAT.CheckedChanged
+                                                                       K_VAT.CheckedChanged,
+                                                                       K_USAGE_SAVE.CheckedChanged,
+                                                                       K_USAGE_POST.CheckedChanged,
+                                                                       K_PURCHASE_SAVE.CheckedChanged,
+                                                                       K_PURCHASE_POST.CheckedChanged
         ' The Focused check skips changes made in code, such as loading values or reverting K_CUR
         ' below, so they do not set Edited or show the warning.
         If sender.Focused Then

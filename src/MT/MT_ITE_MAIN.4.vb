@@ -312,7 +312,8 @@ Partial Public Class MT_ITE_MAIN
                 .Where(Function(apt) TypeOf apt Is CheckedListBox AndAlso CType(apt, CheckedListBox).CheckedItems.Count > 0) _
                 .ToList() _
                 .ForEach(Sub(apt)
-                             CType(apt, CheckedListBox).ClearSelected()
+                             ' The ticks are cleared, not only the selection, so the reload below starts from none.
+                             CType(apt, CheckedListBox).CheckedIndices.Cast(Of Integer).ToList().ForEach(Sub(i) CType(apt, CheckedListBox).SetItemChecked(i, False))
                          End Sub)
 
             .SC1.Panel1.Controls.Cast(Of Control) _
@@ -400,12 +401,12 @@ Partial Public Class MT_ITE_MAIN
             Var_DataSet.Tables(2).Rows.Clear()
 
             Dim Loc_Command As MySqlCommandBuilder
-            ' COALESCE turns a null path into an empty string, so the DirectoryExists check below
-            ' fails instead of the read throwing.
+            ' COALESCE turns a null path, and NullOK a missing row, into an empty string, so the
+            ' DirectoryExists check below fails instead of the read throwing.
             Dim Loc_Path As String = NullOK(GetTable("ame_sys_config",
                                                      "COALESCE(var_name,'')",
                                                      ,
-                                                     {"var_id", "=", "IMG_PATH"}).Rows(0)(0))
+                                                     {"var_id", "=", "IMG_PATH"}).AsEnumerable.ElementAtOrDefault(0)?(0))
             Dim Loc_Index As Integer = 0
             Dim Loc_PicChange As Boolean
             If DirectoryExists(Loc_Path) Then
@@ -430,7 +431,7 @@ Partial Public Class MT_ITE_MAIN
                 Loc_PicChange = True
             End If
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++ Insert Attributes
-            .DGV1.Rows.Cast(Of DataGridViewRow).ToList() _
+            .DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(aps) Not aps.IsNewRow).ToList() _
                     .ForEach(Sub(aps)
                                  With Me
                                      ' Each table 0 row is the item number with one variant's ID

@@ -45,7 +45,7 @@ Partial Public Class MT_ITE_MAIN
                              Nothing, _
                              {"var_id", "=", "IMG_PATH"}, _
                              Nothing, _
-                             Nothing).AsEnumerable().ElementAtOrDefault(0)(0))
+                             Nothing).AsEnumerable().ElementAtOrDefault(0)?(0))
 
             ' DGV4 is rebuilt from the database after the procedure, so it shows the links as
             ' stored.
@@ -98,6 +98,7 @@ Partial Public Class MT_ITE_MAIN
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
                                         Bitmap.Save((dat_dest & "\MT_ITE\thumb\" & r.Cells(11).Value).Replace("\", "/"))
+                                        Bitmap.Dispose() : Oriimage.Dispose()
                                     End Using
                                 Catch ex As Exception
                                 End Try
@@ -155,7 +156,7 @@ Partial Public Class MT_ITE_MAIN
                              Nothing, _
                              {"var_id", "=", "IMG_PATH"}, _
                              Nothing, _
-                             Nothing).AsEnumerable().ElementAtOrDefault(0)(0))
+                             Nothing).AsEnumerable().ElementAtOrDefault(0)?(0))
 
             DGV1.Rows.Clear()
             dat_source = GetProcedure( _
@@ -197,6 +198,7 @@ Partial Public Class MT_ITE_MAIN
                                         Dim Oriimage = System.Drawing.Image.FromStream(stream.BaseStream)
                                         Dim Bitmap = New Bitmap(Oriimage, r.Height, r.Height)
                                         Bitmap.Save((dat_dest & "\MT_ITE\TEMPORARY\thumb\" & r.Cells(11).Value).Replace("\", "/"))
+                                        Bitmap.Dispose() : Oriimage.Dispose()
                                     End Using
 
                                 Catch ex As Exception
@@ -396,7 +398,7 @@ Partial Public Class MT_ITE_MAIN
                              Nothing, _
                              {"var_id", "=", "IMG_PATH"}, _
                              Nothing, _
-                             Nothing).AsEnumerable().ElementAtOrDefault(0)(0)
+                             Nothing).AsEnumerable().ElementAtOrDefault(0)?(0)
 
             ' The item's image folder under product is removed with all its contents.
             If CustomModule.DirectoryExists(var & "\product\" & T_ID.Text.Trim) = True Then
@@ -534,6 +536,8 @@ Partial Public Class MT_ITE_MAIN
         DGV3.Rows.Clear()
 
         DGV4.Rows.Clear()
+        DGV5.Rows.Clear()
+        DGV6.Rows.Clear()
         SC1.Panel1.Controls.Cast(Of Control)().Where(Function(c) TypeOf c Is CustomTextBox).ToList.ForEach(Sub(c)
                                                                                                                c.Text = ""
                                                                                                            End Sub)

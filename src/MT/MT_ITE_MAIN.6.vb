@@ -74,6 +74,7 @@ Partial Public Class MT_ITE_MAIN
                 Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.INSERT_OK)
                 Sub_AddOrRemoveAttribute()
             End If
+            .Dispose()
         End With
     End Sub
     ''' <summary>
@@ -228,6 +229,7 @@ Partial Public Class MT_ITE_MAIN
                         B_N.PerformClick()
                     End With
                 End If
+                .Dispose()
             End With
             '----------------------B_GRO-------------------------------------------------------------------------------------------
         ElseIf sender Is B_GRO Then
@@ -242,6 +244,7 @@ Partial Public Class MT_ITE_MAIN
                         C_PREFIX.SelectedValue = NullOK(.Cells("Prefix Number").Value)
                     End With
                 End If
+                .Dispose()
             End With
             '----------------------B_UOM-------------------------------------------------------------------------------------------
         ElseIf sender Is B_UOM Then
@@ -254,6 +257,7 @@ Partial Public Class MT_ITE_MAIN
                         T_UOM.Text = .Cells(0).Value
                     End With
                 End If
+                .Dispose()
             End With
         ElseIf sender Is Var_Button Then
             '======================================================================================================================
@@ -286,6 +290,7 @@ Partial Public Class MT_ITE_MAIN
                         DGV1_ROW.Cells("Item ID").Value = .Cells(0).Value
                     End With
                 End If
+                .Dispose()
             End With
         End If
     End Sub

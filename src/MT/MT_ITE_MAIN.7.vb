@@ -98,10 +98,11 @@ Partial Public Class MT_ITE_MAIN
     'Link Gambar ke produk 1 per 1
     Sub Event_ButtonAttachClick(ByVal sender As Object, ByVal e As EventArgs) Handles _
     B_ATTACH.Click, CTMS_ATTACH.Click
-        ' The first column of the first IMG_PATH row in ame_sys_config is the shared image root.
+        ' The first column of the first IMG_PATH row in ame_sys_config is the shared image root;
+        ' without that row it is Nothing and the message below is shown.
         Dim AccessPAth As String = GetTable("ame_sys_config", _
                                   "COALESCE(var_name,'')", Nothing, _
-                                     {"var_id", "=", "IMG_PATH"}, Nothing, Nothing).AsEnumerable.ElementAtOrDefault(0)(0)
+                                     {"var_id", "=", "IMG_PATH"}, Nothing, Nothing).AsEnumerable.ElementAtOrDefault(0)?(0)
         ' When the configured root is not reachable, the handler stops before any dialog opens, so
         ' nothing is copied.
         If DirectoryExists(AccessPAth) = False Then
@@ -210,6 +211,7 @@ Partial Public Class MT_ITE_MAIN
                 ' they must be erased here by hand.
                 objGraphics = FLP.CreateGraphics()
                 objGraphics.Clear(SystemColors.ButtonShadow)                'PictureBoxA la refresh graphics kebawah Width,Height jadi tetap ada tanda kotak
+                objGraphics.Dispose()
                 B_REMOVE.Enabled = False
             ElseIf sender Is B_REMOVE_ALL Then
                 If DirectoryExists(ThumbPath) = True Then
@@ -224,10 +226,12 @@ Partial Public Class MT_ITE_MAIN
                                  End Sub)
                 End If
                 FLP.Controls.Clear()
-                Pic_Control.Clear()
+                ' Pic_Control is still Nothing when no picture has been clicked.
+                If Not IsNothing(Pic_Control) Then Pic_Control.Clear()
                 B_REMOVE_ALL.Enabled = False
                 objGraphics = FLP.CreateGraphics()
                 objGraphics.Clear(SystemColors.ButtonShadow)
+                objGraphics.Dispose()
                 B_REMOVE.Enabled = False
             ElseIf sender Is CTMS_REMOVE Then
                 DGV1.Rows.Cast(Of DataGridViewRow) _
@@ -313,6 +317,7 @@ Partial Public Class MT_ITE_MAIN
                 End With
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.ERR, MSG_KEY.EXPTR, ex.Message)
         End Try
     End Sub
     Sub Pic_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -333,6 +338,7 @@ Partial Public Class MT_ITE_MAIN
                 ' the panel removes it.
                 objGraphics.DrawRectangle(PicPen, .Left - 1, .Top - 1, .Width + 1, .Height + 1)
             End With
+            PicPen.Dispose()
         Else
             Pic_Control.Clear()
             objGraphics = FLP.CreateGraphics()
@@ -341,6 +347,7 @@ Partial Public Class MT_ITE_MAIN
             With pic
                 objGraphics.DrawRectangle(PicPen, .Left - 1, .Top - 1, .Width + 1, .Height + 1)
             End With
+            PicPen.Dispose()
         End If
         objGraphics.Dispose()
         B_REMOVE.Enabled = True
@@ -379,10 +386,11 @@ Partial Public Class MT_ITE_MAIN
     Sub Load_Pic(ByVal EntryNo As String)
         Dim AccessPAth As String = GetTable("ame_sys_config", _
                                             "COALESCE(var_name,'')", Nothing, _
-                                            {"var_id", "=", "IMG_PATH"}, Nothing, Nothing).AsEnumerable.ElementAtOrDefault(0)(0)
+                                            {"var_id", "=", "IMG_PATH"}, Nothing, Nothing).AsEnumerable.ElementAtOrDefault(0)?(0)
 
         ' Loading an item clears the gallery, the selection and the working folder before copying,
-        ' so no picture from the previous item remains.
+        ' so no picture from the previous item remains. The old pictures and their tags are disposed.
+        FLP.Controls.Cast(Of Control).ToList().ForEach(Sub(c) c.Dispose())
         FLP.Controls.Clear()
         If Not IsNothing(Pic_Control) Then
             Pic_Control.Clear()
@@ -449,6 +457,7 @@ Partial Public Class MT_ITE_MAIN
 
         objGraphics = FLP.CreateGraphics()
         objGraphics.Clear(SystemColors.ButtonShadow)                'PictureBoxA la refresh graphics kebawah Width,Height jadi tetap ada tanda kotak
+        objGraphics.Dispose()
         B_REMOVE.Enabled = False
         ' Remove All is enabled only when the gallery holds at least one picture.
         If FLP.Controls.Count > 0 Then

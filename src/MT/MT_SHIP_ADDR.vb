@@ -105,6 +105,7 @@ Public Class MT_SHIP_ADDR
                         Me.T_DEL_ZONE.Text = selectedRow.Cells(0).Value
 
                     End If
+                    .Dispose()
 
                 End With
 

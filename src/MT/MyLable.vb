@@ -62,8 +62,8 @@ Class MyLable
         End If
         Try
             mGrowing = True
-            ' Width is fixed and height is unbounded, so the text wraps inside the current width.
-            Dim preferredSize As New Size(Me.Width, Integer.MaxValue)
+            ' The text is measured on one line, so the label widens to show all of it.
+            Dim preferredSize As New Size(Integer.MaxValue, Me.Height)
             preferredSize = TextRenderer.MeasureText(Me.Text, Me.Font, preferredSize, TextFormatFlags.WordBreak)
             ' The 25 covers the padding plus a margin. Example: text measuring 80 gives width 105.
             Me.Width = preferredSize.Width + 25
