@@ -65,7 +65,7 @@ Public Class FL_SET
         Catch ex As Exception
             ' A load error is only reported. The form still opens with whatever was filled before
             ' the failure.
-            Loading_Message(0, MSG_KEY.Error, ex.Message)
+            Loading_Message(MSG_TYPE.Err, MSG_KEY.Error, ex.Message)
         End Try
     End Sub
     Sub MyInsert_Detail()
@@ -93,7 +93,7 @@ Public Class FL_SET
                 System_DefaultVAT = 0
             End If
 
-            Loading_Message(1, MSG_KEY.Enhance)
+            Loading_Message(MSG_TYPE.Information, MSG_KEY.Enhance)
             ' The global flag and an open item form are updated so the lot-number change shows
             ' without reopening that form.
             System_EnableLotNumber = K_LOT.Checked
@@ -116,7 +116,7 @@ Public Class FL_SET
             ' OK closes the dialog only after a save: Mono raises FormClosing as soon as DialogResult is set.
             DialogResult = DialogResult.OK
         Catch ex As Exception
-            Loading_Message(0, MSG_KEY.Error, ex.Message)
+            Loading_Message(MSG_TYPE.Err, MSG_KEY.Error, ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -201,7 +201,7 @@ Public Class FL_SET
                 End With
             End If
         Catch ex As Exception
-            Loading_Message(0, MSG_KEY.Error, ex.Message)
+            Loading_Message(MSG_TYPE.Err, MSG_KEY.Error, ex.Message)
         End Try
     End Sub
 

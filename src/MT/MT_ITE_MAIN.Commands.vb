@@ -420,7 +420,7 @@ Partial Public Class MT_ITE_MAIN
             ' item.
             T_ID.Text = "***NEW***"
             M_SAVE.Tag = Nothing
-            ARR_INDEX(41) = -1
+            ARR_INDEX(OFFSET.Product) = -1
 
             Sub_ControlEnable(True)
 
@@ -439,12 +439,12 @@ Partial Public Class MT_ITE_MAIN
                     .Pro_Param.Add("")
                     .Pro_Param.Add("FALSE")
                     If obj.ShowDialog = Windows.Forms.DialogResult.OK Then
-                        ' B_N is clicked while ARR_INDEX(41) points at the chosen item, and the
+                        ' B_N is clicked while ARR_INDEX(OFFSET.Product) points at the chosen item, and the
                         ' index is reset to -1 right after.
-                        ARR_INDEX(41) = INDEX_NUM("sm_ite", .dgv.SelectedRows(0).Cells(0).Value, "")
+                        ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", .dgv.SelectedRows(0).Cells(0).Value, "")
 
                         B_N.PerformClick()
-                        ARR_INDEX(41) = -1
+                        ARR_INDEX(OFFSET.Product) = -1
 
                         Sub_ControlEnable(True)
                         EnableCtrl(False, M_DELETE, M_ATTACH, M_COPY_1)

@@ -50,7 +50,7 @@ Partial Public Class MT_ITE_MAIN
                 With .SelectedRows.Item(0)
                     Select Case CTRL
                         Case CTRL_KEYPRESS.T_ID
-                            ARR_INDEX(41) = INDEX_NUM("sm_ite", .Cells(0).Value, "")
+                            ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", .Cells(0).Value, "")
                             B_N.PerformClick()
                             F.Close()
                         Case CTRL_KEYPRESS.T_GRO
