@@ -246,7 +246,6 @@ Partial Public Class MT_ITE_MAIN
         If DirectoryExists(Application.StartupPath & "\File\IMG\MT_ITE_MAIN") = True Then
             My.Computer.FileSystem _
                     .GetFiles(Application.StartupPath & "\File\IMG\MT_ITE_MAIN") _
-                    .Cast(Of String) _
                     .ToList() _
                     .ForEach(Sub(r)
                                  Try

@@ -136,14 +136,14 @@ Partial Public Class MT_ITE_MAIN
             If .DGV1.RowCount > 0 Or .DGV4.RowCount > 0 Then
                 With Me
                     .SC1.Panel1.Controls _
-                        .Cast(Of Control).Where(Function(apt) TypeOf apt Is Label AndAlso CType(apt, Label).Font.Strikeout = True) _
+                        .Cast(Of Control).Where(Function(apt) TypeOf apt Is Label AndAlso apt.Font.Strikeout = True) _
                         .ToList().ForEach(Sub(apt)
                                               apt.ForeColor = Color.RoyalBlue
                                           End Sub)
 
                     .SC1.Panel1.Controls _
                          .Cast(Of Control).Where(Function(apt) TypeOf apt Is CustomClass.CustomText OrElse TypeOf apt Is ComboBox) _
-                         .Where(Function(apt) Not CType(apt, Object).Enabled) _
+                         .Where(Function(apt) Not apt.Enabled) _
                          .ToList() _
                          .ForEach(Sub(apt)
                                       ' Back and fore colors are set to the same value, which
@@ -246,7 +246,7 @@ Partial Public Class MT_ITE_MAIN
             ' (FPL_<Tag>) make one list before Function_Recursive combines them.
             .SC1.Panel1.Controls _
                 .Cast(Of Control).Where(Function(apt) TypeOf apt Is ComboBox) _
-                .Where(Function(apt) CType(apt, ComboBox).Visible) _
+                .Where(Function(apt) apt.Visible) _
                 .ToList().ForEach(Sub(apt)
                                       apLst.Add(.SC1.Panel1.Controls("FPL_" & CStr(apt.Tag)).Controls.Cast(Of Control).ToList())
                                   End Sub)
@@ -322,7 +322,7 @@ Partial Public Class MT_ITE_MAIN
                 .ForEach(Sub(apt)
                              ' Every combo box is hidden here, so Sub_GenerateProducts ignores it
                              ' until it is shown again.
-                             CType(apt, ComboBox).Visible = False
+                             apt.Visible = False
                          End Sub)
 
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++

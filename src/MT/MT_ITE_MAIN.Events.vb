@@ -424,7 +424,7 @@ Partial Public Class MT_ITE_MAIN
                 End Select
                 ' The rectangle is the current cell in grid coordinates and drives the popup size
                 ' and placement below.
-                Dim DGV_REC = New Rectangle : DGV_REC = DGV1.GetCellDisplayRectangle(DGV1.CurrentCell.ColumnIndex, DGV1.CurrentCell.RowIndex, False)
+                Dim DGV_REC = DGV1.GetCellDisplayRectangle(DGV1.CurrentCell.ColumnIndex, DGV1.CurrentCell.RowIndex, False)
                 '------------------------------------------------------------------------------------------------------------------
                 Me.Controls.Add(FORM_SEARCH)
                 ' Cells in the lower half of the grid get the popup above them, spanning from the

@@ -89,11 +89,10 @@ Partial Public Class MT_ITE_MAIN
         LBL_THUMB.Size = New Size(65, 16)
         LBL_THUMB.TextAlign = ContentAlignment.TopCenter
         LBL_THUMB.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Bold)
-        Dim tagImage As Label = LBL_THUMB
         ' All pictures share one context menu, so the clicked picture is taken from the menu's
         ' SourceControl rather than from the sender.
         Dim pic As PictureBox = DirectCast(DirectCast(sender, ToolStripMenuItem).Owner, ContextMenuStrip).SourceControl
-        pic.Controls.Add(tagImage)
+        pic.Controls.Add(LBL_THUMB)
     End Sub
     'Link Gambar ke produk 1 per 1
     Sub Event_ButtonAttachClick(ByVal sender As Object, ByVal e As EventArgs) Handles _
@@ -151,7 +150,6 @@ Partial Public Class MT_ITE_MAIN
                         ' The first picture put into an empty gallery is tagged as the main
                         ' thumbnail automatically.
                         If FLP.Controls.Count = 1 Then
-                            Dim tag_parent As Label
                             Dim tagImage As New Label()
                             tagImage.BackColor = Color.Red
                             tagImage.ForeColor = Color.White
@@ -159,8 +157,7 @@ Partial Public Class MT_ITE_MAIN
                             tagImage.Size = New System.Drawing.Size(65, 16)
                             tagImage.TextAlign = System.Drawing.ContentAlignment.TopCenter
                             tagImage.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Bold)
-                            tag_parent = tagImage
-                            picBox.Controls.Add(tag_parent)
+                            picBox.Controls.Add(tagImage)
                         End If
                     Next
                     B_REMOVE_ALL.Enabled = True
@@ -216,7 +213,6 @@ Partial Public Class MT_ITE_MAIN
             ElseIf sender Is B_REMOVE_ALL Then
                 If DirectoryExists(ThumbPath) = True Then
                     My.Computer.FileSystem.GetFiles(ThumbPath) _
-                        .Cast(Of String) _
                         .ToList _
                         .ForEach(Sub(FilePath As String)
                                      ' Each delete can show system dialogs and sends the file to
@@ -437,7 +433,6 @@ Partial Public Class MT_ITE_MAIN
                     AddHandler .DoubleClick, AddressOf Pic_DoubleClick
                     FLP.Controls.Add(picBox)
                     If AccessorPath = Path.GetFileName(strFile) Then
-                        Dim tag_parent As Label
                         Dim tagImage As New Label()
                         tagImage.BackColor = Color.Red
                         tagImage.ForeColor = Color.White
@@ -445,8 +440,7 @@ Partial Public Class MT_ITE_MAIN
                         tagImage.Text = "Thumbnail"
                         tagImage.TextAlign = System.Drawing.ContentAlignment.TopCenter
                         tagImage.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Bold)
-                        tag_parent = tagImage
-                        .Controls.Add(tag_parent)
+                        .Controls.Add(tagImage)
                         ' Clearing the name makes sure at most one picture carries the tag.
                         AccessorPath = ""
                     End If

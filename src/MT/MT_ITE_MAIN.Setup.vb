@@ -24,45 +24,40 @@ Partial Public Class MT_ITE_MAIN
         ' Add any initialization after the InitializeComponent() call.
         Var_Button = DGV1.att_Button
 
-        Dim _G1 As CustomClass.CustomDataGridView = DGV1
-
-        Call GridHeader(_G1,
+        Call GridHeader(DGV1,
                         {"", "Option Code", "Option", "Inventory", "Barcode", "Item Code", "Price", "Delivery", "Min Delivery", "Max Delivery", "Item ID", "Image Path", "Generated"},
                         {4, 10, 15, 7, 10, 10, 10, 7, 8, 8, 15, 8, 8},
                         {"", "Inventory", "Delivery"}, {ColumnType.Normal, ColumnType.Normal, ColumnType.Normal}
                         )
-        Dim _G4 As CustomClass.CustomDataGridView = DGV4
 
-        Call GridHeader(_G4,
+        Call GridHeader(DGV4,
                         {"", "Option Code", "Option", "Inventory", "Barcode", "Item Code", "Price", "Delivery", "Min Delivery", "Max Delivery", "Item ID", "Image Path", "Generated"},
                         {4, 10, 15, 7, 10, 10, 10, 7, 8, 8, 15, 8, 8},
                         {"", "Inventory", "Delivery"}, {ColumnType.Normal, ColumnType.Normal, ColumnType.Normal})
 
-        Dim _G2 As CustomClass.CustomDataGridView = DGV2
-        Call GridHeader(_G2, {"Key", "Value"}, {25, 25})
+        Call GridHeader(DGV2, {"Key", "Value"}, {25, 25})
 
-        Dim _G3 As CustomClass.CustomDataGridView = DGV3
-        Call GridHeader(_G3, {"Key", "Value", "UOM", "Quantity", "Weight", "Width", "Height", "Remark"}, {25, 25, 10, 10, 10, 10, 10, 25})
+        Call GridHeader(DGV3, {"Key", "Value", "UOM", "Quantity", "Weight", "Width", "Height", "Remark"}, {25, 25, 10, 10, 10, 10, 10, 25})
 
 
-        Dim _yt As New DataGridViewImageColumn
+        Dim imageColumn As New DataGridViewImageColumn
 
-        _yt.Name = "Image"
-        _yt.HeaderText = ""
-        _yt.DisplayIndex = 1
-        _yt.Width = 80
-        _yt.Resizable = DataGridViewTriState.[False]
-        _yt.ImageLayout = DataGridViewImageCellLayout.Zoom
+        imageColumn.Name = "Image"
+        imageColumn.HeaderText = ""
+        imageColumn.DisplayIndex = 1
+        imageColumn.Width = 80
+        imageColumn.Resizable = DataGridViewTriState.[False]
+        imageColumn.ImageLayout = DataGridViewImageCellLayout.Zoom
 
-        DGV1.Columns.Add(_yt)
-        Dim _yt2 As DataGridViewImageColumn
+        DGV1.Columns.Add(imageColumn)
+        Dim imageColumnClone As DataGridViewImageColumn
 
         ' A column instance can belong to only one grid, so DGV4 gets a clone.
-        _yt2 = DirectCast(_yt.Clone(), DataGridViewImageColumn)
-        _yt2.Name = "ImageClone"
-        _yt2.DisplayIndex = 1
+        imageColumnClone = DirectCast(imageColumn.Clone(), DataGridViewImageColumn)
+        imageColumnClone.Name = "ImageClone"
+        imageColumnClone.DisplayIndex = 1
 
-        DGV4.Columns.Add(_yt2)
+        DGV4.Columns.Add(imageColumnClone)
 
         DGV1.Columns.Item("").Resizable = DataGridViewTriState.False
         DGV1.Columns.Item("Option Code").Visible = False
@@ -88,11 +83,11 @@ Partial Public Class MT_ITE_MAIN
         ' The order must match Var_Field column by column: id, name, group, UOM, inactive, prefix.
         Var_Control = {T_ID, T_NAME_EN, T_GRO, T_UOM, K_INC, C_PREFIX}
         Var_Where = Nothing
-        Dim __DT As DataTable = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", "").Tables(0)
+        Dim DT As DataTable = GetProcedure("AME_PRO_LOAD_CUR_RATE_DEC", "P1", "DEC_FUN", "P2", "").Tables(0)
         ' With no row, both decimals stay 0 and the formats below become "N0".
-        If __DT.Rows.Count > 0 Then
-            Var_Decimal_Qty = __DT.Rows(0)("int_qty")
-            Var_Decimal_Price = __DT.Rows(0)("int_price")
+        If DT.Rows.Count > 0 Then
+            Var_Decimal_Qty = DT.Rows(0)("int_qty")
+            Var_Decimal_Price = DT.Rows(0)("int_price")
         End If
         ' Indexes 6, 8 and 9 are Price, Min Delivery and Max Delivery. Price uses the price
         ' decimals and the two delivery limits use the quantity decimals, so the decimals must be
@@ -127,24 +122,24 @@ Partial Public Class MT_ITE_MAIN
     End Sub
 
     Public Sub Prefix()
-        Dim __DT As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
+        Dim DT As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
         ' CopyToDataTable throws if no prefix row exists for this module.
-        C_PREFIX.DataSource = __DT.Rows.Cast(Of DataRow)().Where(Function(row) row("Module Id").ToString = "MT-ITE-MAIN").CopyToDataTable()
+        C_PREFIX.DataSource = DT.Rows.Cast(Of DataRow)().Where(Function(row) row("Module Id").ToString = "MT-ITE-MAIN").CopyToDataTable()
         C_PREFIX.DisplayMember = "Format"
         C_PREFIX.ValueMember = "Module Id"
         C_PREFIX.SelectedValue = GetFunction("AME_FUN_PREFIX_CUSTOM_DEF", "P1", UID, "P2", "MT-ITE-MAIN")
     End Sub
 
     Public Sub Prefix_Refresh(ByVal Cmb As ComboBox)
-        Dim __DT As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
+        Dim DT As DataTable = GetProcedure("AME_PRO_SYS_PREFIX_CUSTOM").Tables(0)
 
         ' Rebinding DataSource resets Text, so the typed text is saved here and restored after
         ' binding.
-        Dim __TEXT As String = Cmb.Text.Trim
-        Cmb.DataSource = __DT.Rows.Cast(Of DataRow)().Where(Function(row) row("Module Id").ToString = "MT-ITE-MAIN").CopyToDataTable()
+        Dim Loc_Text As String = Cmb.Text.Trim
+        Cmb.DataSource = DT.Rows.Cast(Of DataRow)().Where(Function(row) row("Module Id").ToString = "MT-ITE-MAIN").CopyToDataTable()
         Cmb.DisplayMember = "Format"
         Cmb.ValueMember = "Module Id"
-        Cmb.Text = __TEXT
+        Cmb.Text = Loc_Text
         Cmb.SelectAll()
     End Sub
 
