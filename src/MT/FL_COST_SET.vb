@@ -57,27 +57,27 @@ Public Class FL_COST_SET
 
             'Check Empty Account Set Up
 
-            Dim dc_NoEmpty As System.Windows.Forms.DataGridViewCell = _
+            Dim dc_Empty As System.Windows.Forms.DataGridViewCell = _
             (From r As DataGridViewRow In DGV2.Rows _
             Where Not r.IsNewRow And NullOK(r.Cells(1).Value) = "" _
             Select r.Cells(1)).FirstOrDefault
 
-            If Not IsNothing(dc_NoEmpty) = True Then
-                Loading_Message(MSG_TYPE.MsgWarning, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = dc_NoEmpty : Exit Sub
+            If Not IsNothing(dc_Empty) = True Then
+                Loading_Message(MSG_TYPE.MsgWarning, MSG_KEY.EMPTY, "Type of Additional COGS") : DGV2.CurrentCell = dc_Empty : Exit Sub
 
             End If
 
             'Check Duplicate Account Set Up
-            Dim var_id_NAME = (From r As DataGridViewRow In DGV2.Rows _
+            Dim Duplicate = (From r As DataGridViewRow In DGV2.Rows _
                                     Where Not r.IsNewRow _
-                                    Group r By Name = New With {Key .ItemId = LCase(r.Cells(1).Value)} Into NameGroup = Group _
-                                    Where NameGroup.Count > 1 And Name.ItemId <> "").FirstOrDefault
+                                    Group r By Name = New With {Key .TypeName = LCase(r.Cells(1).Value)} Into NameGroup = Group _
+                                    Where NameGroup.Count > 1 And Name.TypeName <> "").FirstOrDefault
 
             ' Names are compared lower-cased, so "Freight" and "freight" count as duplicates.
-            If IsNothing(var_id_NAME) = False Then
-                MsgBox("Duplicate Type of Additional COGS : '" & var_id_NAME.Name.ItemId & "'", MsgBoxStyle.Exclamation, AppMsg) : DGV2.Focus()
+            If IsNothing(Duplicate) = False Then
+                MsgBox("Duplicate Type of Additional COGS : '" & Duplicate.Name.TypeName & "'", MsgBoxStyle.Exclamation, AppMsg) : DGV2.Focus()
                 DGV2.CurrentCell = (From r As DataGridViewRow In DGV2.Rows _
-                                    Where LCase(r.Cells(1).Value) = var_id_NAME.Name.ItemId _
+                                    Where LCase(r.Cells(1).Value) = Duplicate.Name.TypeName _
                                     Select r.Cells(1)).LastOrDefault : Exit Sub
             End If
 
@@ -164,7 +164,7 @@ Public Class FL_COST_SET
     Private WithEvents TXT_GRID As TextBox
 
 
-    Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
         MyOverFlowMenuStrip(MAIN)
         ' Set here, not in New: Mono makes the bound columns again when the form is shown.

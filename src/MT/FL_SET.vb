@@ -177,7 +177,7 @@ Public Class FL_SET
         If sender.Focused Then Edited = True
     End Sub
 
-    Sub M_SAVE_Click(sender As Object, e As EventArgs) Handles B_OK.Click
+    Sub B_OK_Click(sender As Object, e As EventArgs) Handles B_OK.Click
         If sender Is B_OK Then
             MyInsert_Detail()
         Else
@@ -205,7 +205,7 @@ Public Class FL_SET
         End Try
     End Sub
 
-    Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
 End Class

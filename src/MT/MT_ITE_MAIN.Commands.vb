@@ -24,7 +24,7 @@ Partial Public Class MT_ITE_MAIN
 
             '/*Running query for link to DGV1*/
             ' A row is meant for linking when the item look-up has put an item in its Item ID cell.
-            Dim var As List(Of DataGridViewRow) = DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothingOrEmptyString(r.Cells(10).Value)).ToList()
+            Dim rows As List(Of DataGridViewRow) = DGV1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not IsNothingOrEmptyString(r.Cells(10).Value)).ToList()
             ' P4 is built as a quoted, comma-separated list of the ID cells. For example, rows A1
             ' and B2 give 'A1','B2'. The procedure runs even when no row is marked, and then P4 is
             ' a single pair of quotes.
@@ -32,11 +32,11 @@ Partial Public Class MT_ITE_MAIN
                             "P1", p_num, _
                             "P2", UID, _
                             "P3", "ITEM_MAIN_LINK", _
-                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
+                            "P4", "'" & String.Join("','", rows.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
             ' The procedure only gets the codes, so the rows' other cells (from Option on, in
             ' sm_ite_det's column order) are stored here.
             Dim cols() As String = {"var_option", "tin_inventory", "var_barcode", "var_item_code", "dec_price", "tin_delivery", "dec_min_delivery", "dec_max_delivery", "var_item_id", "var_image"}
-            var.ForEach(Sub(r) UpdateTable("sm_ite_det", {"var_id", "=", p_num, "AND", "var_code", "=", r.Cells(1).Value}, cols.SelectMany(Function(c, i) {c, r.Cells(i + 2).Value}).ToArray()))
+            rows.ForEach(Sub(r) UpdateTable("sm_ite_det", {"var_id", "=", p_num, "AND", "var_code", "=", r.Cells(1).Value}, cols.SelectMany(Function(c, i) {c, r.Cells(i + 2).Value}).ToArray()))
 
             '/*BIND IMAGE PATH PRODUCT*/
             dat_dest = NullOK(GetTable( _
@@ -87,7 +87,7 @@ Partial Public Class MT_ITE_MAIN
                     IO.Directory.CreateDirectory(dat_dest & "\MT_ITE\thumb")
                 End If
 
-                var.ForEach(Sub(r)
+                rows.ForEach(Sub(r)
                                 Try
                                     ' The source image is always read from the MT_ITE folder, in
                                     ' both branches. The thumbnail is a square sized to the row
@@ -120,13 +120,13 @@ Partial Public Class MT_ITE_MAIN
             End If
 
             ' Rows are removed only after the thumbnail loop, because that loop still reads their
-            ' cells. var is a separate list, so removing grid rows does not disturb the loop.
-            var.ForEach(Sub(r)
+            ' cells. rows is a separate list, so removing grid rows does not disturb the loop.
+            rows.ForEach(Sub(r)
                             DGV1.Rows.Remove(r)
                         End Sub)
 
             ' The tab switches only when at least one row was moved.
-            If var.Count > 0 Then
+            If rows.Count > 0 Then
                 TC1.SelectedTab = TC1_TP2
             End If
 
@@ -140,14 +140,14 @@ Partial Public Class MT_ITE_MAIN
 
             '/*Running query for Unlink to DGV1*/
             ' The rows to unlink are the ones ticked in DGV4's check column.
-            Dim var As List(Of DataGridViewRow) = DGV4.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells(0).Value)).ToList()
+            Dim rows As List(Of DataGridViewRow) = DGV4.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells(0).Value)).ToList()
 
 
             ExecuteProcedue("AME_PRO_EXE_MT_ITE_MAIN_DEL_SP", _
                             "P1", p_num, _
                             "P2", UID, _
                             "P3", "ITEM_MAIN_UNLINK", _
-                            "P4", "'" & String.Join("','", var.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
+                            "P4", "'" & String.Join("','", rows.Select(Function(r) r.Cells(1).Value).ToArray()) & "'")
 
             '/*BIND IMAGE PATH PRODUCT*/
             dat_dest = NullOK(GetTable( _
@@ -191,7 +191,7 @@ Partial Public Class MT_ITE_MAIN
                     IO.Directory.CreateDirectory(dat_dest & "\MT_ITE\TEMPORARY\thumb")
                 End If
 
-                var.ForEach(Sub(r)
+                rows.ForEach(Sub(r)
                                 Try
 
                                     Using stream As New System.IO.StreamReader(dat_dest & "\MT_ITE\" & NullOK(r.Cells(11).Value))
@@ -217,11 +217,11 @@ Partial Public Class MT_ITE_MAIN
 
             End If
 
-            var.ForEach(Sub(r)
+            rows.ForEach(Sub(r)
                             DGV4.Rows.Remove(r)
                         End Sub)
 
-            If var.Count > 0 Then
+            If rows.Count > 0 Then
                 TC1.SelectedTab = TC1_TP1
             End If
 
@@ -276,7 +276,7 @@ Partial Public Class MT_ITE_MAIN
     End Sub
 
     Public Sub Sub_MenuSave()
-        Dim var As String
+        Dim itemId As String
 
         ' A Tag of Nothing means the record was never saved, so the Create permission applies. Any
         ' other Tag means Modify. MyPermission returning True stops the save.
@@ -294,33 +294,33 @@ Partial Public Class MT_ITE_MAIN
             ' called twice: with P3 = 0 for the existence check, and with P3 = 1 for the ID that
             ' is actually inserted. The second value is not checked again.
             If UCase(T_ID.Text.Trim) = "***NEW***" Then
-                var = GetFunction("AME_FUN_PREFIX_CUSTOM", _
+                itemId = GetFunction("AME_FUN_PREFIX_CUSTOM", _
                                   "P1", C_PREFIX.SelectedValue, _
                                   "P2", "MT-ITE-MAIN", _
                                   "P3", 0)
 
 
                 If Exist("sm_ite", _
-                         "var_id", {"var_id", "=", var}, {"item", var}, True) = True Then Exit Sub
+                         "var_id", {"var_id", "=", itemId}, {"item", itemId}, True) = True Then Exit Sub
 
 
-                var = GetFunction("AME_FUN_PREFIX_CUSTOM", _
+                itemId = GetFunction("AME_FUN_PREFIX_CUSTOM", _
                                   "P1", C_PREFIX.SelectedValue, _
                                   "P2", "MT-ITE-MAIN", _
                                   "P3", 1)
 
             Else
                 ' An ID typed by the user is used as entered, after trimming.
-                var = T_ID.Text.Trim
+                itemId = T_ID.Text.Trim
 
                 If Exist("sm_ite", _
-                         "var_id", {"var_id", "=", var}, {"item", var}, True) = True Then Exit Sub
+                         "var_id", {"var_id", "=", itemId}, {"item", itemId}, True) = True Then Exit Sub
             End If
 
 
             ' The header row is written first, so Sub_InsertDetail receives the final ID.
             InsertTable("sm_ite", _
-                        "var_id", var, _
+                        "var_id", itemId, _
                         "var_name", T_NAME_EN.Text.Trim, _
                         "var_groupid", T_GRO.Text.Trim, _
                         "var_uomid", T_UOM.Text.Trim, _
@@ -330,32 +330,32 @@ Partial Public Class MT_ITE_MAIN
                         "var_create", UID, _
                         "dat_created", Now)
 
-            Sub_InsertDetail(var)
+            Sub_InsertDetail(itemId)
 
             ' Setting the Tag sends later saves for this record down the update path.
             M_SAVE.Tag = "SAVE"
-            T_ID.Text = var
+            T_ID.Text = itemId
 
             EnableCtrl(True, M_DELETE, M_ATTACH, M_COPY_1, M_COPY_2)
 
-            MyLog(ModuleType.MT_ITE_MAIN, ActionType.Create, var)
-            Loading_Message(MSG_TYPE.Information, MSG_KEY.Saved, "item", var)
+            MyLog(ModuleType.MT_ITE_MAIN, ActionType.Create, itemId)
+            Loading_Message(MSG_TYPE.Information, MSG_KEY.Saved, "item", itemId)
 
         Else
-            var = T_ID.Text.Trim
+            itemId = T_ID.Text.Trim
 
             ' The update path needs the row to still exist. Otherwise nothing is written and focus
             ' returns to the ID box.
             If Exist("sm_ite", _
-                            "var_id", {"var_id", "=", var}, {"item", var}, False) = False Then
+                            "var_id", {"var_id", "=", itemId}, {"item", itemId}, False) = False Then
 
-                Loading_Message(MSG_TYPE.Warning, MSG_KEY.Not_Exist, "item", var)
+                Loading_Message(MSG_TYPE.Warning, MSG_KEY.Not_Exist, "item", itemId)
                 T_ID.Focus()
                 Exit Sub
             End If
 
             UpdateTable("sm_ite", _
-                         {"var_id", "=", var}, _
+                         {"var_id", "=", itemId}, _
                          "var_name", T_NAME_EN.Text.Trim, _
                          "var_groupid", T_GRO.Text.Trim, _
                          "var_uomid", T_UOM.Text.Trim, _
@@ -365,10 +365,10 @@ Partial Public Class MT_ITE_MAIN
                         "var_modify", UID, _
                         "dat_modified", Now)
 
-            Sub_InsertDetail(var)
+            Sub_InsertDetail(itemId)
 
-            MyLog(ModuleType.MT_ITE_MAIN, ActionType.Update, var)
-            Loading_Message(MSG_TYPE.Information, MSG_KEY.Updated, "item", var)
+            MyLog(ModuleType.MT_ITE_MAIN, ActionType.Update, itemId)
+            Loading_Message(MSG_TYPE.Information, MSG_KEY.Updated, "item", itemId)
 
         End If
         Var_ClickNew = False
@@ -377,7 +377,7 @@ Partial Public Class MT_ITE_MAIN
     End Sub
 
     Public Sub Sub_MenuDelete()
-        Dim var As String
+        Dim imagePath As String
 
         If MyPermission(FrmRep.Master, Permission.Erase, UCase(Me.Name)) = True Then Exit Sub
 
@@ -391,7 +391,7 @@ Partial Public Class MT_ITE_MAIN
                             "P4", "")
 
 
-            var = GetTable( _
+            imagePath = GetTable( _
                              "ame_sys_config", _
                              "COALESCE(var_name,'')", _
                              Nothing, _
@@ -400,8 +400,8 @@ Partial Public Class MT_ITE_MAIN
                              Nothing).AsEnumerable().ElementAtOrDefault(0)?(0)
 
             ' The item's image folder under product is removed with all its contents.
-            If CustomModule.DirectoryExists(var & "\product\" & T_ID.Text.Trim) = True Then
-                My.Computer.FileSystem.DeleteDirectory(var & "\product\" & T_ID.Text.Trim, FileIO.DeleteDirectoryOption.DeleteAllContents)
+            If CustomModule.DirectoryExists(imagePath & "\product\" & T_ID.Text.Trim) = True Then
+                My.Computer.FileSystem.DeleteDirectory(imagePath & "\product\" & T_ID.Text.Trim, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
             MyLog(ModuleType.MT_ITE_MAIN, ActionType.Delete, T_ID.Text.Trim)
@@ -426,12 +426,12 @@ Partial Public Class MT_ITE_MAIN
             EnableCtrl(False, M_DELETE, M_ATTACH, M_COPY_1)
             Var_ClickNew = True
         Else
-            Dim var As String
+            Dim itemId As String
 
             Try
                 ' The ID on screen is captured before B_N loads the chosen item, because loading
                 ' replaces T_ID.
-                var = T_ID.Text.Trim
+                itemId = T_ID.Text.Trim
                 Dim obj As New DIALOG
                 With obj
                     .Pro_ProcedureName = "AME_PRO_DIALOG_MT_ITE_MAIN"
@@ -451,11 +451,11 @@ Partial Public Class MT_ITE_MAIN
                         ' If the ID kept from before the copy exists, the form edits that item
                         ' with the copied data and the next save updates it. Otherwise the form
                         ' becomes a new record.
-                        If Exist("sm_ite", "var_id", {"var_id", "=", var}, {"item", var}, False) = True Then
+                        If Exist("sm_ite", "var_id", {"var_id", "=", itemId}, {"item", itemId}, False) = True Then
                             ' Sub_MenuSave only checks whether the Tag is Nothing, so the text
                             ' "Save" here and "SAVE" elsewhere behave the same.
                             M_SAVE.Tag = "Save"
-                            T_ID.Text = var
+                            T_ID.Text = itemId
                             C_PREFIX.Enabled = False
                         Else
                             T_ID.Text = "***NEW***"

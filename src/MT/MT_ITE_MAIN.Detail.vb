@@ -92,7 +92,7 @@ Partial Public Class MT_ITE_MAIN
                 Return True
             End If
             '++++++++++++++++++++++
-            Dim Loc_Name = (From apt As DataGridViewRow In .DGV1.Rows
+            Dim Loc_Duplicate = (From apt As DataGridViewRow In .DGV1.Rows
                             Where Not apt.IsNewRow
                             Group apt By Key = apt.Cells(1).Value.ToString()
                                 Into Group
@@ -102,14 +102,14 @@ Partial Public Class MT_ITE_MAIN
             ' Rows are grouped by the ID text in column 1. Only the first duplicated ID is
             ' reported. Every row carrying that ID is painted LightCoral, and nothing here resets
             ' that color later.
-            If Not IsNothing(Loc_Name) Then
+            If Not IsNothing(Loc_Duplicate) Then
                 MsgBox("Duplicate Item ID.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AppMsg)
                 .TC1.SelectedTab = .TC1_TP1
                 .DGV1.Focus()
 
                 .DGV1.Rows.Cast(Of DataGridViewRow) _
                     .Where(Function(apt) Not apt.IsNewRow) _
-                    .Where(Function(apt) apt.Cells(1).Value.ToString = Loc_Name.Key) _
+                    .Where(Function(apt) apt.Cells(1).Value.ToString = Loc_Duplicate.Key) _
                     .ToList().ForEach(Sub(apt)
                                           apt.Cells(0).Style.BackColor = Color.LightCoral
                                       End Sub)
@@ -251,7 +251,7 @@ Partial Public Class MT_ITE_MAIN
                                       apLst.Add(.SC1.Panel1.Controls("FPL_" & CStr(apt.Tag)).Controls.Cast(Of Control).ToList())
                                   End Sub)
 
-            Dim apIPLst As List(Of List(Of Control)) = Function_Recursive(apLst, Nothing)
+            Dim apCombinations As List(Of List(Of Control)) = Function_Recursive(apLst, Nothing)
 
             '++++++++++++++++++++++++++++++++++++++++++++++++
             .DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(apt) Not apt.IsNewRow) _
@@ -263,14 +263,14 @@ Partial Public Class MT_ITE_MAIN
                                   End Sub)
 
             '++++++++++++++++++++++++++++++++++++++++++++++++
-            If Not IsNothing(apIPLst) Then
+            If Not IsNothing(apCombinations) Then
                 ' If Function_Recursive returns Nothing, the grid stays empty and the link buttons
                 ' keep their current state.
-                apIPLst.ForEach(Sub(apt)
-                                    Dim apID, apAdd As String
+                apCombinations.ForEach(Sub(apt)
+                                    Dim apID, apOption As String
                                     '++++++++++++++++++++++
                                     apID = ""
-                                    apAdd = ""
+                                    apOption = ""
 
                                     apt.ForEach(Sub(a)
                                                     ' The variant ID is the tag labels' Tags (value
@@ -286,15 +286,15 @@ Partial Public Class MT_ITE_MAIN
                                                     ' ". "Red" and "Large" give "Red, Large"; the
                                                     ' separator is added after every combo except the
                                                     ' last.
-                                                    apAdd += a.Text.Trim()
+                                                    apOption += a.Text.Trim()
 
                                                     If apt.IndexOf(a) < apt.Count - 1 Then
-                                                        apAdd += ", "
+                                                        apOption += ", "
                                                     End If
 
                                                 End Sub)
 
-                                    .DGV1.Rows.Add(False, apID, apAdd)
+                                    .DGV1.Rows.Add(False, apID, apOption)
                                 End Sub)
                 ' Link and unlink stay disabled after generating until Sub_ControlEnable turns
                 ' them back on.

@@ -53,10 +53,10 @@ Partial Public Class MT_ITE_MAIN
     Sub Event_ButtonAddClick(sender As System.Object, e As System.EventArgs)
         Dim BTN = TryCast(sender, LinkLabel)
         Dim DT As DataTable
-        Dim VP As MT_ITE_MAIN_OPTION
+        Dim OptionDialog As MT_ITE_MAIN_OPTION
         DT = GetTable("sm_opt_det T1", "T1.int_id, T1.var_name", Nothing, {"T1.tin_opt_id", "=", BTN.Tag})
-        VP = New MT_ITE_MAIN_OPTION
-        With VP
+        OptionDialog = New MT_ITE_MAIN_OPTION
+        With OptionDialog
             .Param = T_ID.Text.Trim
             ' The caption comes from the label that pairs with the clicked link, found by swapping
             ' the prefix; LL_3 reads from L_3. A missing label makes this line throw.

@@ -44,7 +44,7 @@ Partial Public Class MT_ITE_MAIN
     End Sub
     Sub DoubleClick_KeyPress(sender As Object)
         ' The lookup form is expected among this form's controls under the name "SHOW".
-        Dim F As Form = TryCast(Controls.Item("SHOW"), Form)
+        Dim popup As Form = TryCast(Controls.Item("SHOW"), Form)
         With TryCast(sender, CustomDataGridView)
             If .SelectedRows.Count > 0 Then
                 With .SelectedRows.Item(0)
@@ -52,7 +52,7 @@ Partial Public Class MT_ITE_MAIN
                         Case CTRL_KEYPRESS.T_ID
                             ARR_INDEX(OFFSET.Product) = INDEX_NUM("sm_ite", .Cells(0).Value, "")
                             B_N.PerformClick()
-                            F.Close()
+                            popup.Close()
                         Case CTRL_KEYPRESS.T_GRO
                             T_GRO.Text = .Cells(0).Value
                             C_PREFIX.SelectedValue = NullOK(.Cells("Prefix Number").Value)
@@ -66,7 +66,7 @@ Partial Public Class MT_ITE_MAIN
                             DGV1.EndEdit()
                             rw.Cells("Item ID").Value = .Cells(0).Value
                     End Select
-                    F.Close()
+                    popup.Close()
                 End With
             End If
         End With
@@ -283,8 +283,8 @@ Partial Public Class MT_ITE_MAIN
                                  rw.Cells("Delivery").Value = False
                              End Sub)
             ElseIf sender Is CTMS_PRICE Then
-                Dim SHOW As New MT_ITE_MAIN_PRICE
-                With SHOW
+                Dim PriceDialog As New MT_ITE_MAIN_PRICE
+                With PriceDialog
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
                         DGV1.Rows.Cast(Of DataGridViewRow) _
                             .Where(Function(rw As DataGridViewRow) _
@@ -296,8 +296,8 @@ Partial Public Class MT_ITE_MAIN
                     End If
                 End With
             ElseIf sender Is CTMS_RANGE Then
-                Dim SHOW As New MT_ITE_MAIN_RANGE
-                With SHOW
+                Dim RangeDialog As New MT_ITE_MAIN_RANGE
+                With RangeDialog
                     ' The range dialog receives the price decimal setting before it is shown.
                     .Param.Add(Var_Decimal_Price)
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -399,13 +399,13 @@ Partial Public Class MT_ITE_MAIN
         ' Gallery files for an item are read from the product folder under the image root, in a
         ' sub-folder named by the entry number. Without that folder the gallery stays empty.
         If IO.Directory.Exists(AccessPAth & "\product\" & EntryNo) Then
-            Dim AccessorPath As String = ""
+            Dim ThumbName As String = ""
             Dim dt As DataTable = GetTable("sm_ite_thumb", "COALESCE(var_name, '')",
                              Nothing, {"var_web_id", "=", EntryNo, "AND", "tin_isthumb", "=", 1}, Nothing, Nothing)
             ' The main thumbnail name comes from the first sm_ite_thumb row flagged tin_isthumb =
             ' 1. With no row it stays empty and no picture is tagged.
             If dt.Rows.Count > 0 Then
-                AccessorPath = dt.AsEnumerable.ElementAtOrDefault(0)(0)
+                ThumbName = dt.AsEnumerable.ElementAtOrDefault(0)(0)
             End If
 
             IO.Directory.CreateDirectory(thumbpath)
@@ -432,7 +432,7 @@ Partial Public Class MT_ITE_MAIN
                     AddHandler .Click, AddressOf Pic_Click
                     AddHandler .DoubleClick, AddressOf Pic_DoubleClick
                     FLP.Controls.Add(picBox)
-                    If AccessorPath = Path.GetFileName(strFile) Then
+                    If ThumbName = Path.GetFileName(strFile) Then
                         Dim tagImage As New Label()
                         tagImage.BackColor = Color.Red
                         tagImage.ForeColor = Color.White
@@ -442,7 +442,7 @@ Partial Public Class MT_ITE_MAIN
                         tagImage.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Bold)
                         .Controls.Add(tagImage)
                         ' Clearing the name makes sure at most one picture carries the tag.
-                        AccessorPath = ""
+                        ThumbName = ""
                     End If
                 End With
                 i += 1
@@ -492,7 +492,7 @@ Partial Public Class MT_ITE_MAIN
         End If
     End Sub
 
-    Sub DGV4_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV4.CellDoubleClick
+    Sub DGV4_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV4.CellDoubleClick
         If e.RowIndex <> -1 Then
             Dim rw As DataGridViewRow = DGV4.Rows.Item(e.RowIndex)
             ' A True result from MyPermission stops here before any form opens.

@@ -3,7 +3,7 @@ Imports CustomClass.CustomModule
 Namespace MT
 Public Class MT_ITE_MAIN_OPTION
 
-    Public Sub M_SAVE_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_CANCEL.Click
+    Public Sub Button_Click(sender As Object, e As EventArgs) Handles B_OK.Click, B_CANCEL.Click
         If sender Is B_OK Then
             If InvalidComboBox(C_OPTION, "Invalid Item Attribute") = True Then
                 ' B_OK has no DialogResult of its own (under Mono setting OK closes the dialog at
@@ -22,7 +22,7 @@ Public Class MT_ITE_MAIN_OPTION
 
     
 
-    Public Sub MT_GEN_SET_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
     End Sub
 

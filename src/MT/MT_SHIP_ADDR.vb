@@ -174,14 +174,14 @@ Public Class MT_SHIP_ADDR
     End Sub
     Public Sub DoubleClick_KeyPress(ByVal sender As Object)
         ' Finds the popup by the control name "SHOW" among this form's controls.
-        Dim [myBase] As Form = TryCast(Me.Controls("SHOW"), Form)
+        Dim popup As Form = TryCast(Me.Controls("SHOW"), Form)
         Dim dgv As CustomDataGridView = TryCast(sender, CustomDataGridView)
         If dgv.SelectedRows.Count > 0 Then
             Dim selectedRow As DataGridViewRow = dgv.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_CUS_ZONE : T_DEL_ZONE.Text = selectedRow.Cells(0).Value
             End Select
-            [myBase].Close()
+            popup.Close()
         End If
     End Sub
 
