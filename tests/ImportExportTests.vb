@@ -1,4 +1,4 @@
-' Issue 7: Export and Import on the Item Master (IE.SYS_IE), on items of its own ('T7-' ids).
+' Export and Import on the Item Master (IE.SYS_IE), on items of its own ('T7-' ids).
 Imports System.IO
 Imports CustomClass.CustomModule
 

@@ -1,4 +1,4 @@
-' Issue 4: the Item Master's jobs, run from the main window through the screen's own menu, buttons and handlers.
+' New, save, update, delete, browse and look-up on the Item Master, run from the main window through the screen's own menu, buttons and handlers.
 Imports CustomClass
 Imports CustomClass.CustomModule
 

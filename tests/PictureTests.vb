@@ -1,4 +1,4 @@
-' Issue 6: pictures, thumbnails and attachments of the Item Master, from the main window, on PNG files the tests make.
+' Pictures, thumbnails and attachments of the Item Master, from the main window, on PNG files the tests make.
 Imports System.Drawing.Imaging
 Imports System.IO
 Imports CustomClass

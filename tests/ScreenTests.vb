@@ -1,4 +1,4 @@
-' Issue 3: the item master opens from the main window (CustomModule.F) with the options and types the database holds.
+' The item master opens from the main window (CustomModule.F) with the options and types the database holds.
 ' SettingsTests and ShipAddressTests open the other three screens the same way.
 Imports CustomClass.CustomModule
 

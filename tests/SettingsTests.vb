@@ -1,4 +1,4 @@
-' Issue 8: Advanced Setting (FL_SET) and General Setting (FL_COST_SET), opened from the main window's menu.
+' Advanced Setting (FL_SET) and General Setting (FL_COST_SET), opened from the main window's menu.
 ' Own rows: cost types 801/802 (accounts COGS-801/802), currencies T8A (active) and T8I (inactive); flags reset to FALSE.
 Imports CustomClass
 

@@ -1,4 +1,4 @@
-' Issue 9: the shipping-address dialog opened from the main window as a customer screen opens it.
+' The shipping-address dialog opened from the main window as a customer screen opens it.
 Imports CustomClass
 Imports CustomClass.CustomModule
 

@@ -1,4 +1,4 @@
-' Issue 5: options, tags, attributes, variants, links, copies and the grid menu of the Item Master, from the main
+' Options, tags, attributes, variants, links, copies and the grid menu of the Item Master, from the main
 ' window, on the seeded Color (101 Red, 102 Blue) and Size (103 Small, 104 Large).
 Imports System.IO
 Imports CustomClass
