@@ -16,7 +16,7 @@ Partial Public Class MT_ITE_MAIN
     ''' reported.
     ''' </summary>
     Function Function_AllowSave() As Boolean
-        Dim Loc_Obj As Object
+        Dim Loc_Category As Object
         With Me
             ' Edits still pending in the grids are committed first, so the checks below read the
             ' values the user just typed.
@@ -35,19 +35,19 @@ Partial Public Class MT_ITE_MAIN
             If InvalidTextBoxDatabase(.T_UOM, {"Unit of Measure"}, "ame_mt_uom", "var_id",
                                           "var_id", "=", .T_UOM.Text.Trim, "AND", "COALESCE(tin_inactive, 0)", "=", 0) Then Return True
             '++++++++++++++++++++++
-            Loc_Obj = (From apt As Control In .GB1.Controls
+            Loc_Category = (From apt As Control In .GB1.Controls
                        Where TypeOf apt Is CheckBox
                        Where CType(apt, CheckBox).Checked
                        Select apt.Tag).LastOrDefault()
 
             ' The category is the Tag of the last checked box in GB1's control order. Saving needs
             ' at least one checked box.
-            If IsNothing(Loc_Obj) Then
+            If IsNothing(Loc_Category) Then
                 Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.APP_ERROR, "Category")
                 Return True
             End If
 
-            Var_Category = Loc_Obj
+            Var_Category = Loc_Category
             Dim el As DataGridViewCell = _
                     (From apt As DataGridViewRow In .DGV2.Rows
                      Where Not apt.IsNewRow

@@ -14,7 +14,7 @@ Partial Public Class MT_ITE_MAIN
         'DECLARATION
         Dim TEMP_TEXT As String
         Dim TEMP_O As String
-        Dim TEMP As ComboBox
+        Dim PARENT As ComboBox
         Dim DT As DataTable
         Dim DT1 As DataTable
         '======================================================================================================================
@@ -25,8 +25,8 @@ Partial Public Class MT_ITE_MAIN
             TEMP_TEXT = CB.Text.Trim
             ' Uses the last C_A combo in GB1 as the parent filter. If there is none, the parent id
             ' is 0.
-            TEMP = TryCast(GB1.Controls.OfType(Of Control).Where(Function(X) TypeOf X Is ComboBox).Where(Function(X) X.Name.Contains("C_A")).LastOrDefault, ComboBox)
-            DT = GetTable("sm_typ_det T1", "T1.int_id, T1.var_name", Nothing, {"T1.int_parent", "=", If(IsNothing(TEMP), 0, TEMP.SelectedValue)})
+            PARENT = TryCast(GB1.Controls.OfType(Of Control).Where(Function(X) TypeOf X Is ComboBox).Where(Function(X) X.Name.Contains("C_A")).LastOrDefault, ComboBox)
+            DT = GetTable("sm_typ_det T1", "T1.int_id, T1.var_name", Nothing, {"T1.int_parent", "=", If(IsNothing(PARENT), 0, PARENT.SelectedValue)})
             CB.DataSource = DT
             CB.ValueMember = "int_id"
             CB.DisplayMember = "var_name"
@@ -267,7 +267,7 @@ Partial Public Class MT_ITE_MAIN
             '======================================================================================================================
             'DECLARATION
             Dim DGV1_ROW As DataGridViewRow
-            Dim DT_ALL_ID As String
+            Dim USED_IDS As String
             '======================================================================================================================
             'PROCESS
             DGV1_ROW = DGV1.Rows(DGV1.CurrentCell.RowIndex)
@@ -275,7 +275,7 @@ Partial Public Class MT_ITE_MAIN
             ' Item ID column of DGV4. The current row is left out so its own item can still be
             ' chosen. Rows A, current, C with X in DGV4 give 'A','C','X'. With nothing in either
             ' grid the result is '',''.
-            DT_ALL_ID = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
+            USED_IDS = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
                         String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(10).Value)).Select(Function(X) X.Cells(10).Value).ToArray) & "'"
             Dim FORM_SEARCH As New DIALOG : With FORM_SEARCH
                 .Pro_ProcedureName = "AME_PRO_DIALOG_MT_ITE_IN_MAIN"
@@ -283,7 +283,7 @@ Partial Public Class MT_ITE_MAIN
                 .Pro_Param.Add("FALSE")
                 .Pro_Param.Add("FALSE")
                 .Pro_Param.Add(T_ID.Text.Trim)
-                .Pro_Param.Add(DT_ALL_ID)
+                .Pro_Param.Add(USED_IDS)
                 .Pro_Param.Add(Var_ClickNew)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     With .dgv.SelectedRows(0)
@@ -385,7 +385,7 @@ Partial Public Class MT_ITE_MAIN
             ElseIf e.KeyCode = Keys.F12 Then
                 '------------------------------------------------------------------------------------------------------------------
                 'DECLARATION
-                Dim DT_ID As String
+                Dim USED_IDS As String
                 Dim DGV1_ROW As DataGridViewRow
                 '------------------------------------------------------------------------------------------------------------------
                 'OBJ
@@ -400,7 +400,7 @@ Partial Public Class MT_ITE_MAIN
                 DGV1_ROW = DGV1.Rows(DGV1.CurrentCell.RowIndex)
                 ' Same exclusion list as the Var_Button search: it holds the other rows of DGV1
                 ' plus DGV4, and never the current row.
-                DT_ID = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
+                USED_IDS = "'" & String.Join("','", DGV1.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.Index = DGV1_ROW.Index).Where(Function(X) Not IsNothingOrEmptyString(X.Cells("Item ID").Value)).Select(Function(X) X.Cells("Item ID").Value).ToArray) & "','" & _
                             String.Join("','", DGV4.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not IsNothingOrEmptyString(X.Cells(10).Value)).Select(Function(X) X.Cells(10).Value).ToArray) & "'"
                 ' Only the Item ID column opens the search popup. In any other column F12 moves to
                 ' the last row in the same column and stops.
@@ -412,7 +412,7 @@ Partial Public Class MT_ITE_MAIN
                         FORM_SEARCH.Pro_Param.Add("FALSE")
                         FORM_SEARCH.Pro_Param.Add("FALSE")
                         FORM_SEARCH.Pro_Param.Add(T_ID.Text.Trim)
-                        FORM_SEARCH.Pro_Param.Add(DT_ID)
+                        FORM_SEARCH.Pro_Param.Add(USED_IDS)
                         FORM_SEARCH.Pro_Param.Add(Var_ClickNew)
                     Case Else
                         If DGV1.RowCount > 0 Then

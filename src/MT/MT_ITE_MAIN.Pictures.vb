@@ -129,20 +129,20 @@ Partial Public Class MT_ITE_MAIN
                     ' single shared menu serves every picture added in this batch.
                     Dim CTMS As New ContextMenuStrip
                     CTMS.Items.Add("Main Thumbnail", Nothing, AddressOf Event_MainThumbnail)
-                    For Each p1 In .FileNames
+                    For Each SourceFile In .FileNames
                         Dim picBox As New PictureBox
                         picBox.ContextMenuStrip = CTMS
                         ' The file name is the file's position in the selection plus the last
                         ' gallery number plus one, padded to five digits. With last gallery name
                         ' "00003", the second selected file (index 1) becomes "00005".
-                        Dim newName As String = CStr(Array.IndexOf(.FileNames, p1) + (LastNo + 1)).PadLeft(5, "0")
+                        Dim newName As String = CStr(Array.IndexOf(.FileNames, SourceFile) + (LastNo + 1)).PadLeft(5, "0")
                         picBox.Name = newName
                         picBox.Size = New Size(150, 150)
                         picBox.SizeMode = PictureBoxSizeMode.StretchImage
-                        Dim NewPath As String = ThumbPath & "\" & picBox.Name & Path.GetExtension(p1)
+                        Dim NewPath As String = ThumbPath & "\" & picBox.Name & Path.GetExtension(SourceFile)
                         ' Overwrite is on because numbered names are reused after Load_Pic resets
                         ' the working folder.
-                        My.Computer.FileSystem.CopyFile(p1, NewPath, True)
+                        My.Computer.FileSystem.CopyFile(SourceFile, NewPath, True)
                         picBox.ImageLocation = NewPath
                         AddHandler picBox.Click, AddressOf Pic_Click
                         AddHandler picBox.DoubleClick, AddressOf Pic_DoubleClick

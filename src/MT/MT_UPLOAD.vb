@@ -98,8 +98,8 @@ Public Class MT_UPLOAD
             .Multiselect = True
             If .ShowDialog = DialogResult.OK Then
                 Directory.CreateDirectory(Function_Folder())
-                For Each p1 In .FileNames
-                    File.Copy(p1, Function_Folder() & "\" & Path.GetFileName(p1), True)
+                For Each SourceFile In .FileNames
+                    File.Copy(SourceFile, Function_Folder() & "\" & Path.GetFileName(SourceFile), True)
                 Next
                 Sub_LoadFile()
             End If
